@@ -13,7 +13,7 @@ Imports System.Drawing.Drawing2D
 ''' its reply and updates the displays from it.
 ''' </summary>
 Public Class Motorlab
-    Public Declare Function GetAsyncKeyState Lib "user32" (ByVal vKey As Integer) As Short
+    Public Shared ReadOnly GetAsyncKeyState As Func(Of Integer, Short) = AddressOf User32.GetAsyncKeyState
 
     Public Isconnected As Integer
     Public PowerIsOn As Integer

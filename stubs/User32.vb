@@ -1,0 +1,31 @@
+' Stand-in for user32's GetAsyncKeyState (a Windows DLL that can't be had here): it answers from
+' the real key state of the X server the program runs on, through libX11's XQueryKeymap.
+Module User32
+    Private Declare Function XOpenDisplay Lib "libX11.so.6" (ByVal name As IntPtr) As IntPtr
+    Private Declare Function XQueryKeymap Lib "libX11.so.6" (ByVal display As IntPtr, ByVal keys() As Byte) As Integer
+    Private Declare Function XKeysymToKeycode Lib "libX11.so.6" (ByVal display As IntPtr, ByVal keysym As IntPtr) As Byte
+
+    Private display As IntPtr
+
+    ''' <summary>
+    ''' Non-zero while the key is down. Virtual keys 13 Enter, 27 Esc, 38 Up and 40 Down are known;
+    ''' any other key reads as up.
+    ''' </summary>
+    Public Function GetAsyncKeyState(ByVal vKey As Integer) As Short
+        Dim keysym As Integer
+        Select Case vKey
+            Case 13 : keysym = &HFF0D
+            Case 27 : keysym = &HFF1B
+            Case 38 : keysym = &HFF52
+            Case 40 : keysym = &HFF54
+            Case Else : Return 0
+        End Select
+        If display = IntPtr.Zero Then display = XOpenDisplay(IntPtr.Zero)
+        If display = IntPtr.Zero Then Return 0
+        Dim keys(31) As Byte
+        XQueryKeymap(display, keys)
+        Dim code As Byte = XKeysymToKeycode(display, New IntPtr(keysym))
+        If (keys(code \ 8) And (1 << (code Mod 8))) <> 0 Then Return &H8000S
+        Return 0
+    End Function
+End Module
