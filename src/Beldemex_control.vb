@@ -5,7 +5,7 @@ Module Beldemex_control
     Function velocitycalc()
         Dim RevPerSecond As Single
         ' fullstep 0 doubles the time per revolution.
-        RevPerSecond = (Motorsetup.fullcpr * (2 - fullstep) * steptimeus) / 1000
+        RevPerSecond = (Motorsetup.fullcpr * (2 - Motorlab.fullstep) * steptimeus) / 1000
         RevPerSecond = RevPerSecond / 60000
         ' Zero or negative time, e.g. fullstep = 2, returns 0 rather than dividing by zero.
         If RevPerSecond <= 0 Then

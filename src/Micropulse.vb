@@ -172,7 +172,7 @@ Public Class Micropulse
         End If
 
         If Motorlab.Isconnected = 0 Or Motorlab.PowerIsOn = 0 Then
-            Motorlab.MdiParent = Me
+            Motorlab.MdiParent = Me.MdiParent
             Motorlab.Show()
             Motorlab.WindowState = FormWindowState.Normal
             Motorlab.Focus()
@@ -226,7 +226,7 @@ Public Class Micropulse
         End If
 
         If Motorlab.Isconnected = 0 Or Motorlab.PowerIsOn = 0 Then
-            Motorlab.MdiParent = Me
+            Motorlab.MdiParent = Me.MdiParent
             Motorlab.Show()
             Motorlab.WindowState = FormWindowState.Normal
             Motorlab.Focus()

@@ -1,0 +1,121 @@
+Imports System.Collections.Concurrent
+Imports System.Threading
+
+''' <summary>
+''' Runs every test body on one STA thread, as the program runs on its one UI thread: the forms'
+''' default instances (My.Forms) belong to the thread that made them.
+''' </summary>
+Module Ui
+    Private ReadOnly work As New BlockingCollection(Of Action)
+    Private worker As Thread
+
+    Public Sub Run(ByVal body As Action)
+        If worker Is Nothing Then
+            worker = New Thread(Sub()
+                                    For Each item As Action In work.GetConsumingEnumerable()
+                                        item()
+                                    Next
+                                End Sub)
+            worker.SetApartmentState(ApartmentState.STA)
+            worker.IsBackground = True
+            worker.Start()
+        End If
+        Dim failure As Exception = Nothing
+        Dim done As New ManualResetEventSlim
+        work.Add(Sub()
+                     Try
+                         body()
+                     Catch ex As Exception
+                         failure = ex
+                     Finally
+                         done.Set()
+                     End Try
+                 End Sub)
+        done.Wait()
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    Public ReadOnly Property Forms As Twindemo.My.MyProject.MyForms
+        Get
+            Return Twindemo.My.MyProject.Forms
+        End Get
+    End Property
+
+    ''' <summary>Lets the forms handle their pending messages (activation, painting).</summary>
+    Public Sub Pump()
+        For i As Integer = 1 To 5
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Next
+    End Sub
+
+    ''' <summary>Holds a key down in the X server while the body runs (GetAsyncKeyState reads it).</summary>
+    Public Sub WithKey(ByVal key As String, ByVal body As Action)
+        Process.Start("xdotool", "keydown " & key).WaitForExit()
+        Try
+            body()
+        Finally
+            Process.Start("xdotool", "keyup " & key).WaitForExit()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Answers the next message box with the button of that text, and returns its caption once
+    ''' the body has run.
+    ''' </summary>
+    Public Function Answer(ByVal button As String, ByVal body As Action) As String
+        Dim caption As String = Nothing
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   For Each form As Form In Application.OpenForms
+                                       For Each control As Control In form.Controls
+                                           If TypeOf control Is Button AndAlso control.Text.Replace("&", "") = button Then
+                                               caption = form.Text
+                                               timer.Stop()
+                                               CType(control, Button).PerformClick()
+                                               Return
+                                           End If
+                                       Next
+                                   Next
+                               End Sub
+        timer.Start()
+        body()
+        timer.Stop()
+        Return caption
+    End Function
+End Module
+
+''' <summary>The program's forms as a user reaches them from the main window.</summary>
+Module Program
+    Public Function Main() As Twindemo.TwinLab
+        Dim window = Ui.Forms.TwinLab
+        If Not window.Visible Then window.Show()
+        Return window
+    End Function
+
+    ''' <summary>The bench, opened from the menu, connected and powered on.</summary>
+    Public Function Bench() As Twindemo.Motorlab
+        Main().ToolStripMenuItem1.PerformClick()
+        Ui.Pump()
+        Dim lab = Ui.Forms.Motorlab
+        If lab.Isconnected = 0 Then lab.Connect.PerformClick()
+        If lab.PowerIsOn = 0 Then lab.Power.PerformClick()
+        Return lab
+    End Function
+
+    ''' <summary>The bench with motor n selected in its combo.</summary>
+    Public Function Bench(ByVal n As Integer) As Twindemo.Motorlab
+        Dim lab = Bench()
+        lab.selmot.SelectedIndex = -1
+        lab.selmot.SelectedIndex = n - 1
+        Return lab
+    End Function
+
+    ''' <summary>Sends a manual command with the bench's Send button and returns the reply.</summary>
+    Public Function Send(ByVal command As String) As String
+        Dim lab = Ui.Forms.Motorlab
+        lab.ManuelCommand.Text = command
+        lab.ManuelSend.PerformClick()
+        Return lab.motorrespons
+    End Function
+End Module
