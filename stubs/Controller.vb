@@ -188,7 +188,7 @@ Public Class Controller
         If timeout Then
             moved = 0
         ElseIf memory(239 + 5 * (n - 1)) <> 0 And travelled(n) + steps > 2000 Then
-            moved = 2000 - travelled(n)
+            moved = Math.Max(0, 2000 - travelled(n))
             timeout = True
         End If
         travelled(n) += moved

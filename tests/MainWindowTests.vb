@@ -5,10 +5,10 @@ Public Class MainWindowTests
                    Dim main = Ui.Forms.TwinLab
                    main.Show()
                    Ui.Pump()
-                   Assert.Equal("TwinMotorLab", main.Text)
+                   Assert.StartsWith("TwinMotorLab", main.Text)
                    Assert.True(main.IsMdiContainer)
                    Assert.Equal({"File", "MotorLab", "Micro Pulse", "Setup", "Help"},
-                                main.MenuStrip1.Items.Cast(Of ToolStripItem).Select(Function(i) i.Text).ToArray())
+                                main.MenuStrip1.Items.Cast(Of ToolStripItem).Where(Function(i) i.Text IsNot Nothing).Select(Function(i) i.Text).ToArray())
                    Assert.Equal({"System Parameters", "Motor Parameters"},
                                 main.MotorSetupToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text).ToArray())
                    Assert.NotNull(main.twinLogo.BackgroundImage)

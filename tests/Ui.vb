@@ -103,19 +103,39 @@ Module Program
         Return lab
     End Function
 
-    ''' <summary>The bench with motor n selected in its combo.</summary>
+    ''' <summary>
+    ''' The bench with motor n selected in its combo, after another motor, so that the bench reads
+    ''' its setup (step mode) afresh.
+    ''' </summary>
     Public Function Bench(ByVal n As Integer) As Twindemo.Motorlab
         Dim lab = Bench()
-        lab.selmot.SelectedIndex = -1
+        lab.selmot.SelectedIndex = n Mod 4
         lab.selmot.SelectedIndex = n - 1
         Return lab
     End Function
 
-    ''' <summary>Sends a manual command with the bench's Send button and returns the reply.</summary>
+    ''' <summary>Sends a move or micropulse command with the bench's Send button and returns its reply.</summary>
     Public Function Send(ByVal command As String) As String
         Dim lab = Ui.Forms.Motorlab
         lab.ManuelCommand.Text = command
         lab.ManuelSend.PerformClick()
-        Return lab.motorrespons
+        Return lab.primres
     End Function
+End Module
+
+Module Events
+    ''' <summary>Raises a control's event (OnMouseUp, OnKeyDown, ...) so the handlers wired to it run.</summary>
+    Public Sub Fire(ByVal control As Control, ByVal name As String, ByVal args As EventArgs)
+        control.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance,
+                                    Nothing, {args.GetType()}, Nothing).Invoke(control, {args})
+    End Sub
+
+    Public Sub MouseUp(ByVal control As Control)
+        Fire(control, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+    End Sub
+
+    ''' <summary>Presses a key in a text box: held down in the X server while its KeyDown runs.</summary>
+    Public Sub Press(ByVal box As Control, ByVal key As String)
+        Ui.WithKey(key, Sub() Fire(box, "OnKeyDown", New KeyEventArgs(Keys.None)))
+    End Sub
 End Module
