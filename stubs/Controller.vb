@@ -52,16 +52,19 @@ Public Class Controller
     End Function
 
     Public Sub Purge()
+        Advance()
         EndTimed(False)
         output.Clear()
     End Sub
 
     ''' <summary>DTR raised: a timed line still running ends here, with its prompt.</summary>
     Public Sub RaiseDtr()
+        Advance()
         EndTimed(True)
     End Sub
 
     Public Sub Receive(ByVal text As String)
+        Advance()
         EndTimed(False)
         For Each line As String In text.Split(Chr(13))
             If line <> "" Then RunLine(line)

@@ -5,21 +5,25 @@ Imports System.Threading
 ''' Runs every test body on one STA thread, as the program runs on its one UI thread: the forms'
 ''' default instances (My.Forms) belong to the thread that made them.
 ''' </summary>
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Module Ui
     Private ReadOnly work As New BlockingCollection(Of Action)
-    Private worker As Thread
+    Private ReadOnly worker As Thread = StartWorker()
+
+    Private Function StartWorker() As Thread
+        Dim thread As New Thread(Sub()
+                                     For Each item As Action In work.GetConsumingEnumerable()
+                                         item()
+                                     Next
+                                 End Sub)
+        thread.SetApartmentState(ApartmentState.STA)
+        thread.IsBackground = True
+        thread.Start()
+        Return thread
+    End Function
 
     Public Sub Run(ByVal body As Action)
-        If worker Is Nothing Then
-            worker = New Thread(Sub()
-                                    For Each item As Action In work.GetConsumingEnumerable()
-                                        item()
-                                    Next
-                                End Sub)
-            worker.SetApartmentState(ApartmentState.STA)
-            worker.IsBackground = True
-            worker.Start()
-        End If
         Dim failure As Exception = Nothing
         Dim done As New ManualResetEventSlim
         work.Add(Sub()
@@ -49,19 +53,33 @@ Module Ui
         Next
     End Sub
 
-    ''' <summary>Holds a key down in the X server while the body runs (GetAsyncKeyState reads it).</summary>
+    Private Declare Function XOpenDisplay Lib "libX11.so.6" (ByVal name As IntPtr) As IntPtr
+    Private Declare Function XDefaultRootWindow Lib "libX11.so.6" (ByVal display As IntPtr) As IntPtr
+    Private Declare Function XGrabKeyboard Lib "libX11.so.6" (ByVal display As IntPtr, ByVal window As IntPtr, ByVal ownerEvents As Integer, ByVal pointerMode As Integer, ByVal keyboardMode As Integer, ByVal time As IntPtr) As Integer
+    Private Declare Function XUngrabKeyboard Lib "libX11.so.6" (ByVal display As IntPtr, ByVal time As IntPtr) As Integer
+    Private Declare Function XSync Lib "libX11.so.6" (ByVal display As IntPtr, ByVal discard As Integer) As Integer
+    Private ReadOnly display As IntPtr = XOpenDisplay(IntPtr.Zero)
+
+    ''' <summary>
+    ''' Holds a key down in the X server while the body runs (GetAsyncKeyState reads it). The keyboard
+    ''' is grabbed meanwhile, so the key's events reach no window of the program.
+    ''' </summary>
     Public Sub WithKey(ByVal key As String, ByVal body As Action)
+        XGrabKeyboard(display, XDefaultRootWindow(display), 0, 1, 1, IntPtr.Zero)
+        XSync(display, 0)
         Process.Start("xdotool", "keydown " & key).WaitForExit()
         Try
             body()
         Finally
             Process.Start("xdotool", "keyup " & key).WaitForExit()
+            XUngrabKeyboard(display, IntPtr.Zero)
+            XSync(display, 0)
         End Try
     End Sub
 
     ''' <summary>
-    ''' Answers the next message box with the button of that text, and returns its caption once
-    ''' the body has run.
+    ''' Answers every message box that opens while the body runs with the button of that text, and
+    ''' returns the first one's caption.
     ''' </summary>
     Public Function Answer(ByVal button As String, ByVal body As Action) As String
         Dim caption As String = Nothing
@@ -70,8 +88,7 @@ Module Ui
                                    For Each form As Form In Application.OpenForms
                                        For Each control As Control In form.Controls
                                            If TypeOf control Is Button AndAlso control.Text.Replace("&", "") = button Then
-                                               caption = form.Text
-                                               timer.Stop()
+                                               If caption Is Nothing Then caption = form.Text
                                                CType(control, Button).PerformClick()
                                                Return
                                            End If
@@ -79,8 +96,11 @@ Module Ui
                                    Next
                                End Sub
         timer.Start()
-        body()
-        timer.Stop()
+        Try
+            body()
+        Finally
+            timer.Stop()
+        End Try
         Return caption
     End Function
 End Module
