@@ -23,7 +23,7 @@ Public Class Motorlab
     Public curstepus As Integer
     Public gemlog As Boolean
     Public motornames(4) As String
-    Public mem(4) As Integer
+    Public mem() As Integer = {24, 48, 72, 96, 120}
     Public motorrespons As String
     Public lastactivemotor As String
     Public lastretning As String
@@ -43,7 +43,7 @@ Public Class Motorlab
     Public fullstep As Integer
 
     Public curmotorconfig As Integer
-    Public spinadr As Integer
+    Public spinadr As Integer = 235
 
     ''' <summary>
     ''' Reads the reply to the last command. Driver errors return 'FT_Status=' text instead of a
@@ -260,7 +260,7 @@ Public Class Motorlab
         Power.Update()
         ' Setting the index raises SelectedIndexChanged whenever it changes. That sends an 'M'
         ' command and may reload the motor config, so this line is not display-only.
-        selmot.SelectedIndex = lastactivemotor - 1
+        selmot.SelectedIndex = Readmem("", 1) - 1
         powerinitxt.Visible = False
         Poweronbar.Visible = False
         pontext.Visible = False

@@ -33,6 +33,17 @@ Public Class BenchTests
                    Assert.False(lab.Poweronbar.Visible)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub Issue7_PowerOnAFreshBenchSelectsTheActiveMotor()
+        Ui.Run(Sub()
+                   Ui.Forms.Motorlab = Nothing
+                   Dim lab = Program.Bench()
+                   Dim active = lab.Readmem("", 1)
+                   Assert.Equal(active - 1, lab.selmot.SelectedIndex)
+                   Assert.Equal(CStr(lab.Readmem("", 56 + 24 * (active - 1))), lab.cwpctquick.Text)
+               End Sub)
+    End Sub
 End Class
 
 Public Class BenchJobTests

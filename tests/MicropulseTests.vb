@@ -161,4 +161,18 @@ Public Class MicropulseTests
                    lab.Power.PerformClick()
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub Issue7_OpenedBeforeTheBenchWasShownCalibratesTheActiveMotor()
+        Ui.Run(Sub()
+                   Ui.Forms.Micropulse.Close()
+                   Ui.Forms.Motorlab = Nothing
+                   Ui.Answer("Yes", Sub()
+                                        Program.Main().MicroPulseToolStripMenuItem.PerformClick()
+                                        Ui.Pump()
+                                    End Sub)
+                   Dim lab = Ui.Forms.Motorlab
+                   Assert.Equal(CStr(lab.Readmem("L", 24 * (lab.Readmem("", 1) + 1))), Ui.Forms.Micropulse.poslabel.Text)
+               End Sub)
+    End Sub
 End Class
