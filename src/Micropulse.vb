@@ -18,14 +18,19 @@ Public Class Micropulse
         Dim bitmap As New Bitmap(30, 30)
         Dim g As Graphics = Graphics.FromImage(bitmap)
         Dim drawpenz As New Pen(Color.Red, 1)
-        ' 0 draws a black dot and any other state a red one. A new bitmap is made on each call.
+        ' 0 draws a black dot and any other state a red one. A new bitmap is made on each call,
+        ' and the one shown before is released.
         If state = 0 Then
             g.FillEllipse(Brushes.Black, 5, 5, 10, 10)
         Else
             g.FillEllipse(Brushes.Red, 5, 5, 10, 10)
         End If
+        Dim oldimage As Image = sensordot.Image
         sensordot.Image = bitmap
         sensordot.Update()
+        g.Dispose()
+        drawpenz.Dispose()
+        If oldimage IsNot Nothing Then oldimage.Dispose()
     End Sub
     Private Sub tegnmicropulse(ByVal uprstep As Integer, ByVal upulse As Integer, ByVal count As Integer)
         Dim my1v, my2v, db, i, xst, yst As Integer
@@ -148,10 +153,16 @@ Public Class Micropulse
         g.DrawString("← CCW", drawfont2, Brushes.Black, CInt(xpos(1) - db * 0.4), CInt(my2v + yst * 0.05))
 
 
+        Dim oldimage As Image = Micropulsegraphic.Image
         Micropulsegraphic.Image = bitmap
         Micropulsegraphic.Update()
+        ' The drawing tools and the image shown before are released.
+        For Each used As IDisposable In New IDisposable() {g, dirslin, svarfigur, tynnblue, thickpen, tynnmulspen, uppipen2, msagpentyn, drawfont, drawfont2}
+            used.Dispose()
+        Next
+        If oldimage IsNot Nothing Then oldimage.Dispose()
     End Sub
-    Private Sub Micropulse_Activated(sender As Object, e As System.EventArgs) Handles Me.Activated
+    Private Sub Micropulse_Shown(sender As Object, e As System.EventArgs) Handles Me.Shown
 
         Me.Update()
         Dim answer As Integer
@@ -195,7 +206,7 @@ Public Class Micropulse
         Drivervoltage.Value = Motorlab.Readmem("D", 16)
         upinterval.Value = Motorlab.Readmem("D", 6)
         joystickspeedbar.Value = 5
-        ' This runs on every activation, so returning to the form always recalibrates.
+        ' This runs once each time the window is opened; returning to it does not recalibrate.
         upulsecal()
     End Sub
     Private Sub upulsdistance(ByVal mr As Object)
@@ -401,9 +412,10 @@ Public Class Micropulse
 
     Private Sub uplengthdhow_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles uplengthshow.KeyDown
         If Motorlab.GetAsyncKeyState(13) Then
-            ' Values below 1 are raised to 1, to match uplength.Minimum. Val gives 0 for
-            ' non-numeric text.
+            ' Values below 1 are raised to 1, to match uplength.Minimum, and values above
+            ' uplength.Maximum are lowered to it. Val gives 0 for non-numeric text.
             If Val(uplengthshow.Text) < 1 Then uplengthshow.Text = Str(1)
+            If Val(uplengthshow.Text) > uplength.Maximum Then uplengthshow.Text = Str(uplength.Maximum)
             uplength.Value = Val(uplengthshow.Text)
             Motorlab.SendContCom("WD" & Trim(Str(uplength.Value)) & "@4")
             upulsecal()
@@ -444,6 +456,9 @@ Public Class Micropulse
 
     Private Sub upintervalshow_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles upintervalshow.KeyDown
         If Motorlab.GetAsyncKeyState(13) Then
+            ' The text is held to the upinterval track bar range.
+            If Val(upintervalshow.Text) < upinterval.Minimum Then upintervalshow.Text = Str(upinterval.Minimum)
+            If Val(upintervalshow.Text) > upinterval.Maximum Then upintervalshow.Text = Str(upinterval.Maximum)
             upinterval.Value = Val(upintervalshow.Text)
             Motorlab.SendContCom("WD" & Trim(Str(upinterval.Value)) & "@6")
             upulsecal()

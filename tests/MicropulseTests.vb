@@ -21,6 +21,12 @@ Public Class MicropulseTests
                    Assert.NotNull(mp.Micropulsegraphic.Image)
                    Assert.NotNull(mp.sensordot.Image)
                    Assert.Equal(CStr(lab.curmotorpos()), mp.poslabel.Text)
+                   ' Coming back to the open window does not calibrate it again.
+                   mp.mratio.Text = ""
+                   lab.Activate()
+                   mp.Activate()
+                   Ui.Pump()
+                   Assert.Equal("", mp.mratio.Text)
                End Sub)
     End Sub
 
@@ -63,6 +69,13 @@ Public Class MicropulseTests
                    mp.upintervalshow.Text = "300"
                    Events.Press(mp.upintervalshow, "Return")
                    Assert.Equal(300, lab.Readmem("D", 6))
+                   ' Past the bars' ends the boxes are held to them, as the driver voltage is.
+                   mp.uplengthshow.Text = "2000"
+                   Events.Press(mp.uplengthshow, "Return")
+                   Assert.Equal(1000, lab.Readmem("D", 4))
+                   mp.upintervalshow.Text = "6000"
+                   Events.Press(mp.upintervalshow, "Return")
+                   Assert.Equal(5000, lab.Readmem("D", 6))
                    mp.Drivervoltageshow.Text = "6000"
                    Events.Press(mp.Drivervoltageshow, "Return")
                    Assert.Equal(5000, lab.Readmem("D", 16))
