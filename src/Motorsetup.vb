@@ -235,13 +235,15 @@ Public Class Motorsetup
 
         spindleapp.Checked = spindleappiinit
 
-        ' Only a checked box is written.
+        ' A checked box is written as 1 and a cleared one as 0.
         If spindleapp.Checked = True Then
             ommsg = "W" & Trim("1") _
                           & "@" & Str(Motorlab.spinadr + 4 + 5 * (motornr - 1))
-
-            Motorlab.SendContCom(ommsg)
+        Else
+            ommsg = "W" & Trim("0") _
+                          & "@" & Str(Motorlab.spinadr + 4 + 5 * (motornr - 1))
         End If
+        Motorlab.SendContCom(ommsg)
 
         WriRead.Visible = False
         WriRead.Update()

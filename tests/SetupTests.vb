@@ -59,6 +59,10 @@ Public Class SetupTests
                    Save(setup, "Bench two", 150, setup.senABq, Nothing)
                    Assert.Equal(4, lab.Readmem("", 76))
                    Assert.True(setup.senABq.Checked)
+                   setup.spindleapp.Checked = False
+                   Save(setup, "Bench two", 150, setup.senABq, Nothing)
+                   Assert.False(setup.spindleapp.Checked)
+                   setup.spindleapp.Checked = True
                    setup.cwvoltpct.Text = cw
                    setup.supcur.Text = "500"
                    Save(setup, "Not used", 200, setup.SensBradio, setup.Fullstepradio)
