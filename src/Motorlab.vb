@@ -137,7 +137,7 @@ Public Class Motorlab
     End Sub
     ''' <summary>
     ''' Power-on reads the controller version, the four motor configs and the stored system values,
-    ''' then selects the active motor.
+    ''' then selects the active motor. A driver error stops it, with power left off.
     ''' </summary>
     Public Sub setpoweron()
         Dim BytesRead As Integer
@@ -167,12 +167,16 @@ Public Class Motorlab
             respons = ""
             FT_Status = FT_GetQueueStatus(FT_Handle, FT_RxQ_Bytes)
             If FT_Status <> 0 Then
+                pontext.Text = "Device not ready - Error code " & Str$(FT_Status)
+                Exit Sub
             End If
 
             If FT_RxQ_Bytes > 0 Then
                 respons = Space(FT_RxQ_Bytes + 1)
                 FT_Status = FT_Read_String(FT_Handle, respons, FT_RxQ_Bytes, BytesRead)
                 If FT_Status <> 0 Then
+                    pontext.Text = "Device not ready - Error code " & Str$(FT_Status)
+                    Exit Sub
                 End If
             End If
             ' Pending bytes were drained above, so the single read after 100 ms holds only the 'P'
@@ -182,11 +186,15 @@ Public Class Motorlab
             Sleep(100)
             FT_Status = FT_GetQueueStatus(FT_Handle, FT_RxQ_Bytes)
             If FT_Status <> 0 Then
+                pontext.Text = "Device not ready - Error code " & Str$(FT_Status)
+                Exit Sub
             End If
             If FT_RxQ_Bytes > 0 Then
                 respons = Space(FT_RxQ_Bytes + 1)
                 FT_Status = FT_Read_String(FT_Handle, respons, FT_RxQ_Bytes, BytesRead)
                 If FT_Status <> 0 Then
+                    pontext.Text = "Device not ready - Error code " & Str$(FT_Status)
+                    Exit Sub
                 End If
             End If
             primres = Trim$(respons)
@@ -345,15 +353,18 @@ Public Class Motorlab
             PortOpen.Text = "Device not open - Error code " & Str$(FT_Status)
             Exit Sub
         End If
+        ' From here on a failed step closes the handle again, so the next Connect can open it.
         FT_Status = FT_ResetDevice(FT_Handle)
         If FT_Status <> 0 Then
             PortOpen.Text = "Device reset failed - Error code " & Str$(FT_Status)
+            FT_Close(FT_Handle)
             Exit Sub
         End If
 
         FT_Status = FT_Purge(FT_Handle, 3)
         If FT_Status <> 0 Then
             PortOpen.Text = "Purge buffers failed - Error code " & Str$(FT_Status)
+            FT_Close(FT_Handle)
             Exit Sub
         End If
 
@@ -361,6 +372,7 @@ Public Class Motorlab
         FT_Status = FT_SetBaudRate(FT_Handle, 19200)
         If FT_Status <> 0 Then
             PortOpen.Text = "Set Baud Rate failed - Error code " & Str$(FT_Status)
+            FT_Close(FT_Handle)
             Exit Sub
         End If
 
@@ -370,6 +382,7 @@ Public Class Motorlab
         FT_Status = FT_SetDataCharacteristics(FT_Handle, 8, 0, 0)
         If FT_Status <> 0 Then
             PortOpen.Text = "Set data bits failed - Error code " & Str$(FT_Status)
+            FT_Close(FT_Handle)
             Exit Sub
         End If
 
@@ -377,6 +390,7 @@ Public Class Motorlab
         FT_Status = FT_SetFlowControl(FT_Handle, 0, 0, 0)
         If FT_Status <> 0 Then
             PortOpen.Text = "Set Flow Control failed - Error code " & Str$(FT_Status)
+            FT_Close(FT_Handle)
             Exit Sub
         End If
 
@@ -384,11 +398,13 @@ Public Class Motorlab
         FT_Status = FT_ClrRts(FT_Handle)
         If FT_Status <> 0 Then
             PortOpen.Text = "Set TRS failed - Error code " & Str$(FT_Status)
+            FT_Close(FT_Handle)
             Exit Sub
         End If
         FT_Status = FT_ClrDtr(FT_Handle)
         If FT_Status <> 0 Then
             PortOpen.Text = "Set DTR failed - Error code " & Str$(FT_Status)
+            FT_Close(FT_Handle)
             Exit Sub
         End If
         PortOpen.Text = "Connected:  -  " & FT_Description & " - FT232 serial: " & FT_Serial_Number
@@ -399,8 +415,8 @@ Public Class Motorlab
 
     Private Sub Connect_Click(sender As System.Object, e As System.EventArgs) Handles Connect.Click
 
-        ' Close is skipped if reset or purge fails. The flags are cleared anyway, so the next
-        ' Power click re-reads the setup.
+        ' Purge is skipped if reset fails, but the port is closed either way. The flags are
+        ' cleared, so the next Power click re-reads the setup.
         If Isconnected = 1 Then
             Isconnected = 0
             PortOpen.Text = "Closing port..."
@@ -409,11 +425,8 @@ Public Class Motorlab
             FT_Status = FT_ResetDevice(FT_Handle)
             If FT_Status = 0 Then
                 FT_Status = FT_Purge(FT_Handle, 3)
-
-                If FT_Status = 0 Then
-                    FT_Status = FT_Close(FT_Handle)
-                End If
             End If
+            FT_Status = FT_Close(FT_Handle)
             PortOpen.Text = "Not connected"
             PortOpen.Update()
             Isconnected = 0
@@ -439,12 +452,12 @@ Public Class Motorlab
         LastDate = FileInf.LastWriteTime
 
         version.Text = "Twindemo v1.1 - " & FormatDateTime(LastDate, DateFormat.ShortDate)
-        ' Activated fires on every focus return, not once. fullstep is reset to 0 each time until
-        ' readmotorsetup runs again.
+        ' Activated fires on every focus return, not once. fullstep is reset to 0 only while the
+        ' power is off; once on, readmotorsetup sets it from the selected motor.
         For i = 0 To 4
             mem(i) = 24 * (i + 1)
         Next
-        fullstep = 0
+        If PowerIsOn = 0 Then fullstep = 0
         spinadr = 235
         Me.Update()
     End Sub
@@ -898,6 +911,8 @@ Public Class Motorlab
                 g.DrawString(Str$(tal), fontty, Brushes.Black, xp2 - 15, yp2 + 5)
             ElseIf antal Mod 2 = 0 Then
                 sstr = sstr + 1
+                ' The label sits by this mark, also when the sensor state left it unfilled.
+                xp22 = r2 * Math.Cos(Math.Atan(1) * (vinkp - (0.27 * angyd)) / 45) + xcen
                 g.DrawString(Str$(tal), fontty, Brushes.Black, xp22 + 10, yp2 + 15)
             End If
             antal = antal + 1
@@ -918,8 +933,14 @@ Public Class Motorlab
         Vs_TrackBar.Update()
         VSdisplay.Text = FormatNumber(Vs_TrackBar.Value, 0)
         VSdisplay.Update()
+        Dim oldimage As Image = wheelbox.Image
         wheelbox.Image = bmp
         wheelbox.Update()
+        ' The drawing tools and the image shown before are released.
+        For Each used As IDisposable In New IDisposable() {g, drawPen, greenPen, drawPen2, bluePen, redPen, fontty}
+            used.Dispose()
+        Next
+        If oldimage IsNot Nothing Then oldimage.Dispose()
 
     End Sub
     Private Sub video()
@@ -1116,9 +1137,10 @@ Public Class Motorlab
 
             If (curvs > startvs) Then
                 If (curvs > targetrpm) Then
-                    ' This interpolates inside the last 100 step. For example, with 12 passes,
-                    ' startvs 40, curvs 60 and target 50, the result is 1100 + 100*10/20 = 1150.
-                    vsgain = (voltcount - 1) * 100 + 100 * (curvs - targetrpm) / (curvs - startvs)
+                    ' This interpolates inside the last 100 step, from the speed of the step below.
+                    ' For example, with 12 passes, startvs 40, curvs 60 and target 45, the result is
+                    ' 1100 + 100*5/20 = 1125.
+                    vsgain = (voltcount - 1) * 100 + 100 * (targetrpm - startvs) / (curvs - startvs)
                 End If
             Else
                 vsgain = 100 * voltcount
@@ -1173,7 +1195,8 @@ Public Class Motorlab
                 com1 = "M2"
                 com2 = "M1"
             Case Else
-
+                ' Only motors 1 and 2 run as a pair; nothing is sent for the others.
+                Exit Sub
         End Select
         antal = 0
         ' Stop values 1 and 3 halve the second motor's distance. Any other value doubles it.
@@ -1283,7 +1306,7 @@ Public Class Motorlab
         Vs_TrackBar.Value = vspos
         Vs_TrackBar.Update()
         SendContCom("S0")
-        If count >= 14 Then
+        If count >= 15 Then
             MsgBox("Motor stuck - push ", MsgBoxStyle.Exclamation, "Motor calibration")
         End If
 
@@ -1469,8 +1492,14 @@ Public Class Motorlab
         ' Zero-degree
         g.DrawLine(redPen, bredde - 8, CSng(hoyde - ((oldv + minval) / 2 - inmin) / pixsize), bredde, CSng(hoyde - ((oldv + minval) / 2 - inmin) / pixsize))
 
+        Dim oldimage As Image = wheelbox.Image
         wheelbox.Image = bmp
         wheelbox.Update()
+        ' The drawing tools and the image shown before are released.
+        For Each used As IDisposable In New IDisposable() {g, drawPen, drawPen2, drawnull, bluePen, redPen, drawaksis, greenPen, fontty}
+            used.Dispose()
+        Next
+        If oldimage IsNot Nothing Then oldimage.Dispose()
 
     End Sub
 

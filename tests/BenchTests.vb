@@ -31,6 +31,16 @@ Public Class BenchTests
                    Assert.Equal(lab.Readmem("D", 16), lab.Vs_TrackBar.Value)
                    Assert.Equal(CStr(lab.Readmem("", 21)), lab.sdquick.Text)
                    Assert.False(lab.Poweronbar.Visible)
+                   ' A handle that died under the bench: Power reads nothing and stays off.
+                   lab.Connect.PerformClick()
+                   lab.Connect.PerformClick()
+                   Twindemo.FT_Close(Twindemo.FT_Handle)
+                   lab.Power.PerformClick()
+                   Dim power = lab.PowerIsOn
+                   Dim colour = lab.Power.BackColor
+                   lab.Connect.PerformClick()
+                   Assert.Equal(0, power)
+                   Assert.Equal(Color.LightGray, colour)
                End Sub)
     End Sub
 
@@ -147,8 +157,9 @@ Public Class BenchJobTests
                    Dim limited = CInt(lab.Readmem("D", 16))
                    lab.Vs_TrackBar.Value = old
                    Events.MouseUp(lab.Vs_TrackBar)
-                   ' 200 RPM lies between VS 2300 (197 RPM) and 2400 (206 RPM) for 70 full steps.
-                   Assert.InRange(found, 2301, 2399)
+                   ' 200 RPM lies a third of the way from VS 2300 (197 RPM) to 2400 (206 RPM) for 70
+                   ' full steps.
+                   Assert.InRange(found, 2330, 2336)
                    Assert.Equal(found, shown)
                    Assert.Equal(start, back)
                    Assert.Equal(3100, limited)
@@ -160,6 +171,9 @@ Public Class BenchJobTests
     Public Sub Job16To18_TurnAndTwoMotorButtons()
         Ui.Run(Sub()
                    Dim lab = Program.Bench(3)
+                   ' Coming back to the bench from another window keeps the motor's step mode.
+                   Program.Main().HelpToolStripMenuItem1.PerformClick()
+                   Program.Bench()
                    Dim start3 = lab.curmotorpos()
                    lab.Button1.PerformClick()
                    Assert.Equal("S70,S-70", lab.ManuelCommand.Text)
