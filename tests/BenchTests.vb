@@ -1,6 +1,6 @@
 Public Class BenchTests
     <Fact>
-    Public Sub Job8_ConnectOpensAndClosesThePort()
+    Public Sub ConnectOpensAndClosesThePort()
         Ui.Run(Sub()
                    Dim lab = Program.Bench()
                    lab.Connect.PerformClick()
@@ -14,7 +14,7 @@ Public Class BenchTests
     End Sub
 
     <Fact>
-    Public Sub Job9_PowerAsksWhenNotConnectedAndReadsTheController()
+    Public Sub PowerAsksWhenNotConnectedAndReadsTheController()
         Ui.Run(Sub()
                    Dim lab = Program.Bench()
                    lab.Connect.PerformClick()
@@ -45,7 +45,7 @@ Public Class BenchTests
     End Sub
 
     <Fact>
-    Public Sub Issue7_PowerOnAFreshBenchSelectsTheActiveMotor()
+    Public Sub PowerOnAFreshBenchSelectsTheActiveMotor()
         Ui.Run(Sub()
                    Ui.Forms.Motorlab = Nothing
                    Dim lab = Program.Bench()
@@ -56,9 +56,9 @@ Public Class BenchTests
     End Sub
 End Class
 
-Public Class BenchJobTests
+Public Class PoweredBenchTests
     <Fact>
-    Public Sub Job10_SelectingAMotorShowsItsConfig()
+    Public Sub SelectingAMotorShowsItsConfig()
         Ui.Run(Sub()
                    Dim lab = Program.Bench(3)
                    Assert.Equal(3, lab.Readmem("", 1))
@@ -75,7 +75,7 @@ Public Class BenchJobTests
     End Sub
 
     <Fact>
-    Public Sub Job11_ManualCommandIsSentLoggedAndDrawn()
+    Public Sub ManualCommandIsSentLoggedAndDrawn()
         Ui.Run(Sub()
                    Dim lab = Program.Bench(3)
                    Dim start = lab.curmotorpos()
@@ -99,7 +99,7 @@ Public Class BenchJobTests
     End Sub
 
     <Fact>
-    Public Sub Job12_ZeroSetsThePositionToZero()
+    Public Sub ZeroSetsThePositionToZero()
         Ui.Run(Sub()
                    Dim lab = Program.Bench(3)
                    lab.setzero.PerformClick()
@@ -108,7 +108,7 @@ Public Class BenchJobTests
     End Sub
 
     <Fact>
-    Public Sub Job13_ReleasingTheVsBarWritesVs()
+    Public Sub ReleasingTheVsBarWritesVs()
         Ui.Run(Sub()
                    Dim lab = Program.Bench(3)
                    Dim old = lab.Readmem("D", 16)
@@ -123,7 +123,7 @@ Public Class BenchJobTests
     End Sub
 
     <Fact>
-    Public Sub Job14_EnterInTheQuickBoxesWritesTheirAddresses()
+    Public Sub EnterInTheQuickBoxesWritesTheirAddresses()
         Ui.Run(Sub()
                    Dim lab = Program.Bench(3)
                    Dim boxes = {lab.vuquick, lab.suquick, lab.vdquick, lab.sdquick, lab.cwpctquick, lab.ccwpctquick}
@@ -141,7 +141,7 @@ Public Class BenchJobTests
     End Sub
 
     <Fact>
-    Public Sub Job15_TuneRpmFindsVsAndReturnsTheMotor()
+    Public Sub TuneRpmFindsVsAndReturnsTheMotor()
         Ui.Run(Sub()
                    Dim lab = Program.Bench(3)
                    Dim old = lab.Readmem("D", 16)
@@ -168,7 +168,7 @@ Public Class BenchJobTests
     End Sub
 
     <Fact>
-    Public Sub Job16To18_TurnAndTwoMotorButtons()
+    Public Sub TurnAndTwoMotorButtons()
         Ui.Run(Sub()
                    Dim lab = Program.Bench(3)
                    ' Coming back to the bench from another window keeps the motor's step mode.
@@ -195,7 +195,7 @@ Public Class BenchJobTests
     End Sub
 
     <Fact>
-    Public Sub Job19_EndStopIsFoundAndBackedOffFrom()
+    Public Sub EndStopIsFoundAndBackedOffFrom()
         Ui.Run(Sub()
                    Dim lab = Program.Bench(4)
                    lab.setzero.PerformClick()
@@ -213,7 +213,7 @@ Public Class BenchJobTests
     End Sub
 
     <Fact>
-    Public Sub Job20_AnalogSensorTestFillsDefaultsAndPlots()
+    Public Sub AnalogSensorTestFillsDefaultsAndPlots()
         Ui.Run(Sub()
                    Dim lab = Program.Bench(3)
                    lab.Senscurrent.Text = ""
@@ -235,7 +235,7 @@ Public Class BenchJobTests
     End Sub
 
     <Fact>
-    Public Sub Job21_LogOptions()
+    Public Sub LogOptions()
         Ui.Run(Sub()
                    Dim lab = Program.Bench(3)
                    lab.Motorlog.Checked = True
@@ -255,7 +255,7 @@ Public Class BenchJobTests
     End Sub
 
     <Fact>
-    Public Sub Job22_EscStopsARunningCommand()
+    Public Sub EscStopsARunningCommand()
         Ui.Run(Sub()
                    Program.Bench(3)
                    Dim clock = Stopwatch.StartNew()

@@ -1,6 +1,6 @@
 Public Class MainWindowTests
     <Fact>
-    Public Sub Job1_StartOpensMainWindow()
+    Public Sub StartOpensMainWindow()
         Ui.Run(Sub()
                    Dim main = Ui.Forms.TwinLab
                    main.Show()
@@ -16,7 +16,7 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub Job3_HelpOpensMaximizedInsideMainWindow()
+    Public Sub HelpOpensMaximizedInsideMainWindow()
         Ui.Run(Sub()
                    Dim main = Program.Main()
                    main.HelpToolStripMenuItem1.PerformClick()
@@ -29,7 +29,7 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub Job4_MotorLabOpensBenchWithVersion()
+    Public Sub MotorLabOpensBenchWithVersion()
         Ui.Run(Sub()
                    Dim main = Program.Main()
                    main.ToolStripMenuItem1.PerformClick()
@@ -43,7 +43,7 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub Jobs5To7_MenusOpenTheirWindows()
+    Public Sub MenusOpenTheirWindows()
         Ui.Run(Sub()
                    Dim main = Program.Main()
                    Program.Bench()

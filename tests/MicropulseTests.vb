@@ -9,7 +9,7 @@ Public Class MicropulseTests
     End Function
 
     <Fact>
-    Public Sub Job24_OpeningReadsRegistersAndCalibrates()
+    Public Sub OpeningReadsRegistersAndCalibrates()
         Ui.Run(Sub()
                    Dim mp = Open()
                    Dim lab = Ui.Forms.Motorlab
@@ -31,7 +31,7 @@ Public Class MicropulseTests
     End Sub
 
     <Fact>
-    Public Sub Job25_CalibrateGivesTheStepFigures()
+    Public Sub CalibrateGivesTheStepFigures()
         Ui.Run(Sub()
                    Dim mp = Open()
                    mp.prebasic.PerformClick()
@@ -48,7 +48,7 @@ Public Class MicropulseTests
     End Sub
 
     <Fact>
-    Public Sub Job26_LengthIntervalAndVoltageAreWrittenAndRecalibrated()
+    Public Sub LengthIntervalAndVoltageAreWrittenAndRecalibrated()
         Ui.Run(Sub()
                    Dim mp = Open()
                    Dim lab = Ui.Forms.Motorlab
@@ -84,7 +84,7 @@ Public Class MicropulseTests
     End Sub
 
     <Fact>
-    Public Sub Job27_CommandBoxRunsCommandsAndWalksTheHistory()
+    Public Sub CommandBoxRunsCommandsAndWalksTheHistory()
         Ui.Run(Sub()
                    Dim mp = Open()
                    mp.prebasic.PerformClick()
@@ -104,7 +104,7 @@ Public Class MicropulseTests
     End Sub
 
     <Fact>
-    Public Sub Job28_SensorTransitionButtons()
+    Public Sub SensorTransitionButtons()
         Ui.Run(Sub()
                    Dim mp = Open()
                    mp.prebasic.PerformClick()
@@ -121,7 +121,7 @@ Public Class MicropulseTests
     End Sub
 
     <Fact>
-    Public Sub Job29_JoystickJogsUntilReleased()
+    Public Sub JoystickJogsUntilReleased()
         Ui.Run(Sub()
                    Dim mp = Open()
                    Dim lab = Ui.Forms.Motorlab
@@ -143,7 +143,7 @@ Public Class MicropulseTests
     End Sub
 
     <Fact>
-    Public Sub Job30_Presets()
+    Public Sub Presets()
         Ui.Run(Sub()
                    Dim mp = Open()
                    mp.Button3.PerformClick()
@@ -158,7 +158,7 @@ Public Class MicropulseTests
     End Sub
 
     <Fact>
-    Public Sub Issue3_NoToPowerShowsTheBenchInTheMainWindow()
+    Public Sub NoToPowerShowsTheBenchInTheMainWindow()
         Ui.Run(Sub()
                    Ui.Forms.Micropulse.Close()
                    Dim lab = Program.Bench(3)
@@ -176,7 +176,7 @@ Public Class MicropulseTests
     End Sub
 
     <Fact>
-    Public Sub Issue7_OpenedBeforeTheBenchWasShownCalibratesTheActiveMotor()
+    Public Sub OpenedBeforeTheBenchWasShownCalibratesTheActiveMotor()
         Ui.Run(Sub()
                    Ui.Forms.Micropulse.Close()
                    Ui.Forms.Motorlab = Nothing

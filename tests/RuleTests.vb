@@ -1,4 +1,4 @@
-''' <summary>The rules the jobs rest on: how the bench reads a reply, and the speed it works out.</summary>
+''' <summary>The rules the forms rest on: how the bench reads a reply, and the speed it works out.</summary>
 Public Class RuleTests
     <Fact>
     Public Sub SendContComReadsMovesAndMicropulses()

@@ -10,7 +10,7 @@ Public Class SetupTests
     End Function
 
     <Fact>
-    Public Sub Job31_SelectingAMotorReadsItsValues()
+    Public Sub SelectingAMotorReadsItsValues()
         Ui.Run(Sub()
                    Dim setup = MotorSetup(3)
                    Dim lab = Ui.Forms.Motorlab
@@ -38,7 +38,7 @@ Public Class SetupTests
     End Sub
 
     <Fact>
-    Public Sub Job32_SaveWritesTheValuesAndThePackedSensorType()
+    Public Sub SaveWritesTheValuesAndThePackedSensorType()
         Ui.Run(Sub()
                    Dim setup = MotorSetup(2)
                    Dim lab = Ui.Forms.Motorlab
@@ -72,7 +72,7 @@ Public Class SetupTests
     End Sub
 
     <Fact>
-    Public Sub Job33_QuadratureDisablesTheStepModes()
+    Public Sub QuadratureDisablesTheStepModes()
         Ui.Run(Sub()
                    Dim setup = MotorSetup(3)
                    setup.senABq.Checked = True
@@ -93,7 +93,7 @@ Public Class SetupTests
     End Function
 
     <Fact>
-    Public Sub Jobs34And35_SystemParametersLoadAndSave()
+    Public Sub SystemParametersLoadAndSave()
         Ui.Run(Sub()
                    Dim sys = SystemParameters()
                    Dim lab = Ui.Forms.Motorlab
@@ -122,7 +122,7 @@ Public Class SetupTests
     End Sub
 
     <Fact>
-    Public Sub Job36_RestoreEepromWritesTheFactoryTable()
+    Public Sub RestoreEepromWritesTheFactoryTable()
         Ui.Run(Sub()
                    Dim sys = SystemParameters()
                    Dim lab = Ui.Forms.Motorlab
