@@ -411,7 +411,7 @@ Public Class Micropulse
     End Sub
 
     Private Sub uplengthdhow_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles uplengthshow.KeyDown
-        If Motorlab.GetAsyncKeyState(13) Then
+        If Motorlab.GetAsyncKeyState(Keys.Enter) Then
             ' Values below 1 are raised to 1, to match uplength.Minimum, and values above
             ' uplength.Maximum are lowered to it. Val gives 0 for non-numeric text.
             If Val(uplengthshow.Text) < 1 Then uplengthshow.Text = Str(1)
@@ -423,7 +423,7 @@ Public Class Micropulse
     End Sub
 
     Private Sub Drivervoltageshow_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Drivervoltageshow.KeyDown
-        If Motorlab.GetAsyncKeyState(13) Then
+        If Motorlab.GetAsyncKeyState(Keys.Enter) Then
             Dim drv As Single
             drv = Val(Drivervoltageshow.Text)
             ' The clamp matches the Drivervoltage track bar range of 0..5000.
@@ -455,7 +455,7 @@ Public Class Micropulse
     End Sub
 
     Private Sub upintervalshow_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles upintervalshow.KeyDown
-        If Motorlab.GetAsyncKeyState(13) Then
+        If Motorlab.GetAsyncKeyState(Keys.Enter) Then
             ' The text is held to the upinterval track bar range.
             If Val(upintervalshow.Text) < upinterval.Minimum Then upintervalshow.Text = Str(upinterval.Minimum)
             If Val(upintervalshow.Text) > upinterval.Maximum Then upintervalshow.Text = Str(upinterval.Maximum)
@@ -517,9 +517,8 @@ Public Class Micropulse
     End Sub
 
     Private Sub mmcommand_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles mmcommand.KeyDown
-        ' The handler polls the live key state instead of e.KeyCode. 40 is the down arrow, 38 the
-        ' up arrow and 13 Enter.
-        If Motorlab.GetAsyncKeyState(40) Then
+        ' The handler polls the live key state instead of e.KeyCode.
+        If Motorlab.GetAsyncKeyState(Keys.Down) Then
             ' Key down
             Dim sa1(Motorlab.comstack.Count + 1) As String
             If Motorlab.stackidx < Motorlab.comstack.Count Then Motorlab.stackidx = Motorlab.stackidx + 1
@@ -530,7 +529,7 @@ Public Class Micropulse
             mmcommand.Update()
         End If
 
-        If Motorlab.GetAsyncKeyState(38) Then
+        If Motorlab.GetAsyncKeyState(Keys.Up) Then
             ' Key up
             Dim sa1(Motorlab.comstack.Count + 1) As String
             If Motorlab.stackidx > 0 Then Motorlab.stackidx = Motorlab.stackidx - 1
@@ -541,7 +540,7 @@ Public Class Micropulse
             mmcommand.Update()
         End If
 
-        If Motorlab.GetAsyncKeyState(13) Or runmmcom = 1 Then runmmcommand(sender, e)
+        If Motorlab.GetAsyncKeyState(Keys.Enter) Or runmmcom = 1 Then runmmcommand(sender, e)
 
     End Sub
     Private Sub joymove()
@@ -557,7 +556,7 @@ Public Class Micropulse
                 Else
                     upuls = "U-1"
                 End If
-                Write_Data_String(upuls & Chr(13))
+                Write_Data_String(upuls & vbCr)
                 Sleep(40 - (intervaln - 10))
             End If
             joystickspeedbar.Update()
@@ -568,7 +567,7 @@ Public Class Micropulse
 
         ' With the speed bar at its default 1..10 range, the D value is (10 - v)^2: 81 at 1, 25 at
         ' 5, 0 at 10.
-        Write_Data_String("Q,U1,X10000,D" & Trim(Str(CInt((10 - joystickspeedbar.Value) ^ 2))) & Chr(13))
+        Write_Data_String("Q,U1,X10000,D" & Trim(Str(CInt((10 - joystickspeedbar.Value) ^ 2))) & vbCr)
 
     End Sub
 
@@ -609,7 +608,7 @@ Public Class Micropulse
 
         Motorlab.nowheeldraw = 1
 
-        Write_Data_String("Q,U-1,X10000,D" & Trim(Str(CInt((10 - joystickspeedbar.Value) ^ 2))) & Chr(13))
+        Write_Data_String("Q,U-1,X10000,D" & Trim(Str(CInt((10 - joystickspeedbar.Value) ^ 2))) & vbCr)
     End Sub
 
     Private Sub mpccw_MouseLeave(sender As Object, e As System.EventArgs) Handles mpccw.MouseLeave

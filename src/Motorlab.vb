@@ -111,7 +111,7 @@ Public Class Motorlab
             End If
             ' Any nonzero key state counts as pressed, including the 'pressed since last query'
             ' bit. Esc only pulses DTR (set, 10 ms, clear). It does not leave the loop by itself.
-            If GetAsyncKeyState(27) Then
+            If GetAsyncKeyState(Keys.Escape) Then
                 FT_SetDtr(FT_Handle)
                 Sleep(10)
                 FT_Status = FT_ClrDtr(FT_Handle)
@@ -120,7 +120,7 @@ Public Class Motorlab
 
         komma = InStr(res, "Steptime(us)=")
         If komma > 0 Then
-            pvt = InStr(komma, res, Chr(10))
+            pvt = InStr(komma, res, vbLf)
             ' 13 is the length of the 'Steptime(us)=' label. The number must be followed by a line
             ' feed. Values of 10 or less are ignored, so curstepus keeps its previous value.
             tid = Val(Trim$(Mid(res, komma + 13, pvt - komma - 13)))
@@ -148,7 +148,7 @@ Public Class Motorlab
         Dim pvt As Integer
         Dim pro As Integer
         If Isconnected = 0 Then
-            If vbYes <> MsgBox("Device not connected." & Chr(13) & "Connect now?", vbYesNo, "-") Then
+            If vbYes <> MsgBox("Device not connected." & vbCr & "Connect now?", vbYesNo, "-") Then
                 Exit Sub
             End If
             OpenCommPort()
@@ -181,7 +181,7 @@ Public Class Motorlab
             End If
             ' Pending bytes were drained above, so the single read after 100 ms holds only the 'P'
             ' answer.
-            BytesToWrite = "P" & Chr(13)
+            BytesToWrite = "P" & vbCr
             Write_Data_String(BytesToWrite)
             Sleep(100)
             FT_Status = FT_GetQueueStatus(FT_Handle, FT_RxQ_Bytes)
@@ -332,7 +332,7 @@ Public Class Motorlab
             End If
             Exit Sub
         End If
-        FT_Serial_Number = Strings.Left(dispstat, InStr(1, dispstat, Chr(0)) - 1)
+        FT_Serial_Number = Strings.Left(dispstat, InStr(1, dispstat, vbNullChar) - 1)
 
         For i = 1 To numDevs
             devnr = i - 1
@@ -342,7 +342,7 @@ Public Class Motorlab
                 PortOpen.Text = "Dev count = " & Str$(numDevs) & "Device description not ready - Check cable - Error code " & Str$(FT_Status)
                 Exit Sub
             End If
-            FT_Description = Strings.Left(dispstat, InStr(1, dispstat, Chr(0)) - 1)
+            FT_Description = Strings.Left(dispstat, InStr(1, dispstat, vbNullChar) - 1)
             ' If no description contains the marker, the last device listed is opened.
             If InStr(FT_Description, "BRIBEZA") > 0 Then Exit For
         Next i
@@ -521,7 +521,7 @@ Public Class Motorlab
         Dim Maxpowlimit As Integer
         Dim curpowercal As Single
         If Isconnected = 0 Then
-            If vbYes <> MsgBox("Device not connected." & Chr(13) & "Connect now?", vbYesNo, "-") Then
+            If vbYes <> MsgBox("Device not connected." & vbCr & "Connect now?", vbYesNo, "-") Then
                 Exit Sub
             End If
             OpenCommPort()
@@ -540,7 +540,7 @@ Public Class Motorlab
         End If
 
 
-        BytesToWrite = comstring + Chr(13)
+        BytesToWrite = comstring + vbCr
         Write_Data_String(BytesToWrite)
 
         ' The reply wait is 2x the last step time in loop passes. The default 3000 gives 6000.
@@ -605,23 +605,23 @@ Public Class Motorlab
             ' after it on that line are joined, so 'mA=12 (of 500)' gives 12500.
             pvt = InStr(primres, "ensor")
             If pvt > 0 Then
-                pro = InStr(pvt, primres, Chr(10))
-                pvtstr = Mid$(primres, pvt, InStr(pvt, primres, Chr(10)) - pvt)
+                pro = InStr(pvt, primres, vbLf)
+                pvtstr = Mid$(primres, pvt, InStr(pvt, primres, vbLf) - pvt)
                 posstr = Regex.Replace(pvtstr, "[^-\d]", "")
                 sensorstate = Val(posstr)
             End If
 
             pvt = InStr(primres, "(us)")
             If pvt > 0 Then
-                pro = InStr(pvt, primres, Chr(10))
-                pvtstr = Mid$(primres, pvt, InStr(pvt, primres, Chr(10)) - pvt)
+                pro = InStr(pvt, primres, vbLf)
+                pvtstr = Mid$(primres, pvt, InStr(pvt, primres, vbLf) - pvt)
                 posstr = Regex.Replace(pvtstr, "[^-\d]", "")
                 Beldemex_control.steptimeus = Val(posstr)
             End If
             pvt = InStr(primres, "mA")
             If pvt > 0 Then
-                pro = InStr(pvt, primres, Chr(10))
-                pvtstr = Mid$(primres, pvt, InStr(pvt, primres, Chr(10)) - pvt)
+                pro = InStr(pvt, primres, vbLf)
+                pvtstr = Mid$(primres, pvt, InStr(pvt, primres, vbLf) - pvt)
                 posstr = Regex.Replace(pvtstr, "[^-\d]", "")
                 curmA = Val(posstr)
                 ' While the step time reads 0 the current is shown as 0. The upper clamp relies on
@@ -787,9 +787,9 @@ Public Class Motorlab
 
         ' Keys are polled with GetAsyncKeyState rather than read from e. Any key press while Enter
         ' is held also sends.
-        If GetAsyncKeyState(13) Then
+        If GetAsyncKeyState(Keys.Enter) Then
             ManuelSend_Click(sender, e)
-        ElseIf GetAsyncKeyState(40) Then
+        ElseIf GetAsyncKeyState(Keys.Down) Then
             ' The array has Count+1 slots. CopyTo puts the newest entry at 0 and leaves the last
             ' slot empty, so stepping past the oldest shows a blank box.
             ReDim commarr(comstack.Count)
@@ -797,7 +797,7 @@ Public Class Motorlab
             comstack.CopyTo(commarr, 0)
             ManuelCommand.Text = commarr(stackidx)
             ManuelCommand.Update()
-        ElseIf GetAsyncKeyState(38) Then
+        ElseIf GetAsyncKeyState(Keys.Up) Then
             ReDim commarr2(comstack.Count)
             If stackidx > 0 Then stackidx = stackidx - 1
             comstack.CopyTo(commarr2, 0)
@@ -1052,26 +1052,26 @@ Public Class Motorlab
 
     Private Sub vuquick_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles vuquick.KeyDown
         ' The box text is sent as typed, with no numeric check.
-        If GetAsyncKeyState(13) Then SendContCom("W" & Trim$(vuquick.Text) & "@18")
+        If GetAsyncKeyState(Keys.Enter) Then SendContCom("W" & Trim$(vuquick.Text) & "@18")
     End Sub
 
     Private Sub suquick_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles suquick.KeyDown
-        If GetAsyncKeyState(13) Then SendContCom("W" & Trim$(suquick.Text) & "@19")
+        If GetAsyncKeyState(Keys.Enter) Then SendContCom("W" & Trim$(suquick.Text) & "@19")
     End Sub
 
     Private Sub vdquick_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles vdquick.KeyDown
-        If GetAsyncKeyState(13) Then SendContCom("W" & Trim$(vdquick.Text) & "@20")
+        If GetAsyncKeyState(Keys.Enter) Then SendContCom("W" & Trim$(vdquick.Text) & "@20")
     End Sub
     Private Sub sdquick_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles sdquick.KeyDown
-        If GetAsyncKeyState(13) Then SendContCom("W" & Trim$(sdquick.Text) & "@21")
+        If GetAsyncKeyState(Keys.Enter) Then SendContCom("W" & Trim$(sdquick.Text) & "@21")
     End Sub
 
     Private Sub ccwpctquick_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles ccwpctquick.KeyDown
-        If GetAsyncKeyState(13) Then SendContCom("W" & Trim$(ccwpctquick.Text) & "@" & Trim$(Str(57 + 24 * (lastactivemotor - 1))))
+        If GetAsyncKeyState(Keys.Enter) Then SendContCom("W" & Trim$(ccwpctquick.Text) & "@" & Trim$(Str(57 + 24 * (lastactivemotor - 1))))
     End Sub
 
     Private Sub cwpctquick_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles cwpctquick.KeyDown
-        If GetAsyncKeyState(13) Then SendContCom("W" & Trim$(cwpctquick.Text) & "@" & Trim$(Str(56 + 24 * (lastactivemotor - 1))))
+        If GetAsyncKeyState(Keys.Enter) Then SendContCom("W" & Trim$(cwpctquick.Text) & "@" & Trim$(Str(56 + 24 * (lastactivemotor - 1))))
     End Sub
     Private Sub tunerpmbox_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles tunerpmbox.KeyDown
         Dim voltcount As Integer
@@ -1084,7 +1084,7 @@ Public Class Motorlab
         Dim vsgain As Integer
         Dim Rvs As Integer
 
-        If GetAsyncKeyState(13) Then
+        If GetAsyncKeyState(Keys.Enter) Then
             Rvs = 0
             interval = 0.01
             targetrpm = Val(tunerpmbox.Text)

@@ -16,9 +16,9 @@ Module D2XX
     Public Function FT_GetDeviceString(ByVal index As Long, ByRef buffer As String, ByVal flags As Integer) As Integer
         If index <> 0 Then Return 2
         If flags = &H40000001 Then
-            buffer = SerialNumber & Chr(0)
+            buffer = SerialNumber & vbNullChar
         ElseIf flags = &H40000002 Then
-            buffer = Description & Chr(0)
+            buffer = Description & vbNullChar
         Else
             Return 2
         End If

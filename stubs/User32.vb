@@ -8,24 +8,23 @@ Module User32
     Private display As IntPtr
 
     ''' <summary>
-    ''' Non-zero while the key is down. Virtual keys 13 Enter, 27 Esc, 38 Up and 40 Down are known;
-    ''' any other key reads as up.
+    ''' Non-zero while the key is down. Enter, Esc, Up and Down are known; any other key reads as up.
     ''' </summary>
     Public Function GetAsyncKeyState(ByVal vKey As Integer) As Short
         Dim keysym As Integer
         Select Case vKey
-            Case 13 : keysym = &HFF0D
-            Case 27 : keysym = &HFF1B
-            Case 38 : keysym = &HFF52
-            Case 40 : keysym = &HFF54
+            Case Keys.Enter : keysym = &HFF0D
+            Case Keys.Escape : keysym = &HFF1B
+            Case Keys.Up : keysym = &HFF52
+            Case Keys.Down : keysym = &HFF54
             Case Else : Return 0
         End Select
         If display = IntPtr.Zero Then display = XOpenDisplay(IntPtr.Zero)
         If display = IntPtr.Zero Then Return 0
-        Dim keys(31) As Byte
-        XQueryKeymap(display, keys)
+        Dim keymap(31) As Byte
+        XQueryKeymap(display, keymap)
         Dim code As Byte = XKeysymToKeycode(display, New IntPtr(keysym))
-        If (keys(code \ 8) And (1 << (code Mod 8))) <> 0 Then Return &H8000S
+        If (keymap(code \ 8) And (1 << (code Mod 8))) <> 0 Then Return &H8000S
         Return 0
     End Function
 End Module
