@@ -218,7 +218,6 @@ Public Class Micropulse
         Dim spulshab, sag, answer, intret As Integer
         Dim ratio As Single
         Dim motstep As Integer
-        Dim scal As Integer
 
         ' Check USB - connected
         If Motorlab.Isconnected = 0 Then
@@ -243,7 +242,6 @@ Public Class Micropulse
             Motorlab.Focus()
             Motorlab.WindowState = FormWindowState.Maximized
         End If
-        scal = iscalibrated
         micstate = 0
 
         ' vis calibrating tekst

@@ -141,7 +141,6 @@ Public Class Motorlab
     ''' </summary>
     Public Sub setpoweron()
         Dim BytesRead As Integer
-        Dim primindex As Integer
         Dim primvarg As Integer
         Dim BytesToWrite As String
         Dim respons As String
@@ -277,7 +276,6 @@ Public Class Motorlab
     Public Sub addtoinfo(ByVal txt As String, ByVal col As Color)
         Dim lcnt As Integer
         Dim linestring As String
-        Dim fontst() As String
 
 
         If Motorlog.Checked Then
@@ -492,34 +490,24 @@ Public Class Motorlab
         Dim BytesToWrite As String
         Dim sacc As String
         Dim BytesRead As Integer
-        Dim primindex As Integer
-        Dim primvarg As Integer
         Dim pvt As Integer
         Dim pro As Integer
-        Dim count() As Integer
-        Dim pos As Integer
         Dim posstr As String
         Dim pvtstr As String
         Dim comtype As String
         Dim anglestr As String
         Dim pos1 As Integer
         Dim pos2 As Integer
-        Dim pos3 As Integer
-        Dim pos4 As Integer
         Dim Power As Single
         Dim velocity As Single
         Dim maxpower As Single
         Dim velpwm As Single
-        Dim retning As Single
         Dim Rval As Byte
         Dim Gval As Byte
         Dim Bval As Byte
         Dim ledstr As String
-        Dim musica As Byte
-        Dim musicb As Byte
         Dim Maxsupcur As Integer
         Dim Maxpowlimit As Integer
-        Dim curpowercal As Single
         If Isconnected = 0 Then
             If vbYes <> MsgBox("Device not connected." & vbCr & "Connect now?", vbYesNo, "-") Then
                 Exit Sub
@@ -815,15 +803,12 @@ Public Class Motorlab
         Dim ycen As Long
         Dim r1 As Long
         Dim r2 As Long
-        Dim r3 As Long
         Dim angyd As Single
         Dim vinkl_factor As Single
         Dim bredde As Integer
         Dim hoyde As Integer
         Dim sstr As Integer
         Dim tal As Integer
-        Dim sxt As Single
-        Dim syt As Single
         Dim vinkp As Single
         Dim vinkslut As Single
         Dim gemvinkp As Single
@@ -833,22 +818,18 @@ Public Class Motorlab
         Dim yp2 As Single
         Dim antal As Integer
 
-        Dim fps As Integer
         Dim bmp As Bitmap
         Dim g As Graphics
         Dim drawPen As Pen
         Dim drawPen2 As Pen
-        Dim drawPen4 As Pen
         Dim bluePen As Pen
         Dim greenPen As Pen
         Dim redPen As Pen
         Dim fontty As Font
-        Dim tid As Integer
         Dim xp11 As Single
         Dim yp11 As Single
         Dim xp22 As Single
         Dim yp22 As Single
-        Dim lastinfo As Integer
 
         bredde = wheelbox.Size.Width
         hoyde = wheelbox.Size.Height
@@ -944,45 +925,6 @@ Public Class Motorlab
 
     End Sub
     Private Sub video()
-        Dim bredde As Integer
-        Dim hoyde As Integer
-        Dim xcen As Long
-        Dim ycen As Long
-        Dim r1 As Long
-        Dim r2 As Long
-
-        Dim fps As Integer
-        Dim bmp As Bitmap
-        Dim g As Graphics
-        Dim drawPen As Pen
-        Dim drawPen2 As Pen
-        Dim drawPenbl As Pen
-        Dim judy As Font
-
-        Dim angle As Single
-        Dim xp1 As Single
-        Dim yp1 As Single
-
-        Dim xp21 As Single
-        Dim yp21 As Single
-
-        Dim xp22 As Single
-        Dim yp22 As Single
-
-        Dim xp31 As Single
-        Dim yp31 As Single
-
-        Dim xp32 As Single
-        Dim yp32 As Single
-
-        Dim xp41 As Single
-        Dim yp41 As Single
-
-        Dim xp42 As Single
-        Dim yp42 As Single
-
-        Dim p1 As Integer
-        Dim p2 As Integer
     End Sub
     Private Sub readmotorsetup()
         Dim ustr As String
@@ -1076,7 +1018,7 @@ Public Class Motorlab
     Private Sub tunerpmbox_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles tunerpmbox.KeyDown
         Dim voltcount As Integer
         Dim maxvscount As Integer
-        Dim targervs, curvs, startvs, maxpowval As Single
+        Dim curvs, startvs As Single
         Dim interval As Single
         Dim start As Integer
         Dim targetrpm As Single
@@ -1173,7 +1115,6 @@ Public Class Motorlab
         Dim com1 As String
         Dim coml1 As Integer
         Dim com2 As String
-        Dim coml2 As Integer
         Dim commandstr As String
         Dim stopdist As Integer
         Dim stopverdi As Integer
@@ -1247,19 +1188,16 @@ Public Class Motorlab
     ''' 10-step moves.
     ''' </summary>
     Private Sub endstopcal_Click(sender As System.Object, e As System.EventArgs) Handles endstopcal.Click
-        Dim Maxwordstr As String
         Dim Stopstr As String
         Dim leftstr As String
 
         Dim Maxword As Long
-        Dim stopword As Integer
         Dim highstopword As Integer
         Dim lowstopword As Integer
         Dim lowpos As Long
         Dim curspdpwm As Integer
         Dim vspos As Integer
         Dim count As Integer
-        Dim lbel As String
 
         SendContCom("Q-")
         Maxword = CLng(Val(maxstrokebox.Text))
@@ -1324,7 +1262,6 @@ Public Class Motorlab
         Dim laststate As Integer
         Dim updown As Integer
         Dim forbindelcount As Integer
-        Dim newval As Integer
         Dim pvt As Integer
         Dim pvt1 As Integer
         Dim pvtstr As String
@@ -1333,7 +1270,6 @@ Public Class Motorlab
         Dim newcurrent As Integer
         Dim teststeps As Integer
         Dim stepsize As Integer
-        Dim totput As String
         Dim pmV() As Integer
         Dim count As Integer
 
@@ -1411,13 +1347,9 @@ Public Class Motorlab
         Dim bredde As Integer
         Dim hoyde As Integer
         Dim xp1 As Long
-        Dim xp2 As Long
         Dim data As Integer
         Dim total_data As Integer
-        Dim yp1 As Long
-        Dim yp2 As Long
         Dim oldv As Integer
-        Dim diff As Single
 
         Dim grads As Integer
         Dim pixsize As Integer

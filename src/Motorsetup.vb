@@ -85,7 +85,7 @@ Public Class Motorsetup
 
         Motorlab.SendContCom(readstr)
 
-        Dim answ As String = Motorlab.primres
+        Dim answ As String
 
         Dim z As Integer = 1
 
@@ -172,7 +172,6 @@ Public Class Motorsetup
         Motorlab.MotorID.Text = motornavn
 
         For i = 1 To 10
-            Dim aaa As String = Mid(motornavn, i, 1)
             ommsg = "W" & Trim(Str(Asc(Mid(motornavn, i, 1)))) _
                          & "@" & Trim(Str((i - 1) + 60 + 24 * (motornr - 1)))
             Motorlab.SendContCom(ommsg)
