@@ -478,21 +478,21 @@ Public Class Micropulse
         If InStr("  " & mmcommand.Text.ToUpper, "Q") > 0 And InStr("  " & mmcommand.Text.ToUpper, "Q-") = 0 Then quietmode = 1
         If quietmode = 1 Then Motorlab.SendContCom("Q-")
 
-        If InStr("  " & mmcommand.Text.ToUpper, CStr("UN")) > 0 Or InStr("  " & mmcommand.Text.ToUpper, CStr("UP")) > 0 Then
+        If InStr("  " & mmcommand.Text.ToUpper, "UN") > 0 Or InStr("  " & mmcommand.Text.ToUpper, "UP") > 0 Then
             antupuls.Text = Str(Motorlab.AntMicropulse) & " Micropulses in " & mmcommand.Text
             antupuls.Visible = True
             antupuls.Update()
             ' InStr("UN") also matches "UN-", so the sign is checked inside. UP is tested after
             ' UN, so a command that contains both ends with the UP state.
-            If InStr("  " & mmcommand.Text.ToUpper, CStr("UN")) > 0 Then
-                If InStr("  " & mmcommand.Text.ToUpper, CStr("UN-")) > 0 Then
+            If InStr("  " & mmcommand.Text.ToUpper, "UN") > 0 Then
+                If InStr("  " & mmcommand.Text.ToUpper, "UN-") > 0 Then
                     micstate = 2
                 Else
                     micstate = 6
                 End If
             End If
-            If InStr("  " & mmcommand.Text.ToUpper, CStr("UP")) > 0 Then
-                If InStr("  " & mmcommand.Text.ToUpper, CStr("UP-")) > 0 Then
+            If InStr("  " & mmcommand.Text.ToUpper, "UP") > 0 Then
+                If InStr("  " & mmcommand.Text.ToUpper, "UP-") > 0 Then
                     micstate = 5
                 Else
                     micstate = 3
@@ -547,7 +547,7 @@ Public Class Micropulse
         joymousemove = 1
         While 1 = 1
             intervaln = (50 - Math.Abs(joystickspeedbar.Value - 50))
-            upuls = ("")
+            upuls = ""
             If intervaln < 45 Then
                 If joystickspeedbar.Value > 50 Then
                     upuls = "U1"

@@ -205,7 +205,7 @@ Public Class Motorlab
                     pro = InStr(pvt, motorrespons, "by")
                     ' pvt + 4 skips '***' and one more character. The text runs up to the
                     ' character before 'by'. The part after the next '. ' runs up to a space.
-                    contversion = Mid$(motorrespons, pvt + 0, pro - pvt - 1)
+                    contversion = Mid$(motorrespons, pvt, pro - pvt - 1)
                     pvt = InStr(pro, motorrespons, ". ")
                     pro = InStr(pvt + 3, motorrespons, " ")
                     contversion = contversion & " -" & Mid$(motorrespons, pvt + 1, pro - pvt - 1)
@@ -236,7 +236,7 @@ Public Class Motorlab
                 pontext.Text = "Reading motor #" & Trim$(Str(primvarg)) & " config..."
                 pontext.Update()
 
-                Motorsetup.getmotorconfig((primvarg))
+                Motorsetup.getmotorconfig(primvarg)
                 selmot.Items.Add(Trim$(Str(primvarg)) & ": " & Motorsetup.motornavn)
                 motornames(primvarg) = Motorsetup.motornavn
                 Poweronbar.Value = primvarg * 20
@@ -255,8 +255,8 @@ Public Class Motorlab
             sdquick.Text = Trim$(Str(Readmem("", 21)))
             ' Per-motor values lie in blocks 24 apart. Motor 2 uses 80 and 81. lastactivemotor is
             ' a string and is converted to a number here.
-            cwpctquick.Text = Trim$(Str(Readmem("", Trim$(Str(56 + 24 * (lastactivemotor - 1))))))
-            ccwpctquick.Text = Trim$(Str(Readmem("", Trim$(Str(57 + 24 * (lastactivemotor - 1))))))
+            cwpctquick.Text = Trim$(Str(Readmem("", 56 + 24 * (lastactivemotor - 1))))
+            ccwpctquick.Text = Trim$(Str(Readmem("", 57 + 24 * (lastactivemotor - 1))))
 
             Lognone.Checked = gemlog
             Poweronbar.Value = 95
@@ -548,7 +548,7 @@ Public Class Motorlab
                     If pvt > 0 Then
                         pvt = pvt + 4
                         pro = InStr(pvt, motorrespons, "by")
-                        contversion = Mid$(motorrespons, pvt + 0, pro - pvt - 1)
+                        contversion = Mid$(motorrespons, pvt, pro - pvt - 1)
                         pvt = InStr(pro, motorrespons, ". ")
                         pro = InStr(pvt + 3, motorrespons, " ")
                         contversion = contversion & " -" & Mid$(motorrespons, pvt + 1, pro - pvt - 1)
@@ -581,8 +581,8 @@ Public Class Motorlab
 
                 readmotorsetup()
                 Lognone.Checked = gemlog
-                cwpctquick.Text = Trim$(Str(Readmem("", Trim$(Str(56 + 24 * (lastactivemotor - 1))))))
-                ccwpctquick.Text = Trim$(Str(Readmem("", Trim$(Str(57 + 24 * (lastactivemotor - 1))))))
+                cwpctquick.Text = Trim$(Str(Readmem("", 56 + 24 * (lastactivemotor - 1))))
+                ccwpctquick.Text = Trim$(Str(Readmem("", 57 + 24 * (lastactivemotor - 1))))
             End If
             ' This line, unlike curmotorpos, has no clamp. lastactivemotor must be 0..4 or the mem
             ' index throws. mem(1..4) holds 48, 72, 96, 120.
@@ -741,7 +741,7 @@ Public Class Motorlab
         Dim comstr As String
 
         comstr = "R" & Trim$(Type) & Trim$(Str(Adr))
-        SendContCom((comstr))
+        SendContCom(comstr)
         Return Val(Strings.Right(motorrespons, Len(motorrespons) - InStr(motorrespons, ":")))
     End Function
     ''' <summary>
@@ -759,7 +759,7 @@ Public Class Motorlab
 
         ' Duplicates are not pushed. The text is stored as typed but sent uppercased.
         If Not comstack.Contains(ManuelCommand.Text) Then
-            comstack.Push((ManuelCommand.Text))
+            comstack.Push(ManuelCommand.Text)
         End If
         stackidx = 0
         SendContCom(ManuelCommand.Text.ToUpper())
@@ -964,7 +964,7 @@ Public Class Motorlab
         motornr = 1 + selmot.SelectedIndex
         If motornr >= 3 Then
             Sensorcalbox.Visible = True
-            Senscurrent.Text = Trim$(Str(Readmem("", Trim$(Str(55 + 24 * (motornr - 1))))))
+            Senscurrent.Text = Trim$(Str(Readmem("", 55 + 24 * (motornr - 1))))
         End If
         If motornr <= 2 Then
             Sensorcalbox.Visible = False
@@ -1282,7 +1282,7 @@ Public Class Motorlab
             lbel = "W" & Trim$(Str(newcurrent)) & "@" & Trim$(Str(55 + 24 * (motornr - 1))) & ",M" & Trim$(Str(motornr))
             SendContCom(lbel)
         Else
-            Senscurrent.Text = Trim$(Str(Readmem("", Trim$(Str(55 + 24 * (motornr - 1))))))
+            Senscurrent.Text = Trim$(Str(Readmem("", 55 + 24 * (motornr - 1))))
             Senscurrent.Update()
         End If
 
@@ -1395,7 +1395,7 @@ Public Class Motorlab
         g.DrawLine(drawnull, waxis, xcen, bredde - 10, xcen)
         total_data = UBound(sensval) - LBound(sensval)
         ' total_data equals stepsize. Slots never filled plot as 0 mV.
-        bredgr = (bredde - waxis) / (total_data + 0)
+        bredgr = (bredde - waxis) / total_data
 
         ' oldv starts at -1 and minval at 6000. If every reading is below -1, the upper line stays
         ' at -1 mV.
@@ -1405,7 +1405,7 @@ Public Class Motorlab
             pos = hoyde / 2 - sensval(data) / pixsize
             xp1 = waxis + (bredgr * (data - 1))
 
-            g.FillEllipse(Brushes.Red, (xp1 - 2), (pos - 2), (4), (4))
+            g.FillEllipse(Brushes.Red, xp1 - 2, pos - 2, 4, 4)
             If data > 1 Then
                 g.DrawLine(drawPen, xold, yold, xp1, pos)
             End If

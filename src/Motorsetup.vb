@@ -77,7 +77,7 @@ Public Class Motorsetup
             ' address; for motor 2 that is R84 to R93.
             readstr += "R" + Trim(Str((i - 1) + 60 + 24 * (motornr - 1)))
             If i < 10 Then
-                readstr += (",")
+                readstr += ","
             End If
             i = i + 1
 
@@ -236,10 +236,10 @@ Public Class Motorsetup
 
         ' A checked box is written as 1 and a cleared one as 0.
         If spindleapp.Checked = True Then
-            ommsg = "W" & Trim("1") _
+            ommsg = "W1" _
                           & "@" & Str(Motorlab.spinadr + 4 + 5 * (motornr - 1))
         Else
-            ommsg = "W" & Trim("0") _
+            ommsg = "W0" _
                           & "@" & Str(Motorlab.spinadr + 4 + 5 * (motornr - 1))
         End If
         Motorlab.SendContCom(ommsg)
