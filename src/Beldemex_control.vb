@@ -3,20 +3,20 @@ Module Beldemex_control
     Public steptimeus As Integer
 
     Function velocitycalc()
-        Dim RevPerSecond As Single
+        Dim RevPerMinute As Single
         ' fullstep 0 doubles the time per revolution.
-        RevPerSecond = (Motorsetup.fullcpr * (2 - Motorlab.fullstep) * steptimeus) / 1000
-        RevPerSecond = RevPerSecond / 60000
+        RevPerMinute = (Motorsetup.fullcpr * (2 - Motorlab.fullstep) * steptimeus) / 1000
+        RevPerMinute = RevPerMinute / 60000
         ' Zero or negative time, e.g. fullstep = 2, returns 0 rather than dividing by zero.
-        If RevPerSecond <= 0 Then
-            RevPerSecond = 0
+        If RevPerMinute <= 0 Then
+            RevPerMinute = 0
         Else
-            RevPerSecond = 1 / RevPerSecond ' convert to steps per second
+            RevPerMinute = 1 / RevPerMinute ' convert minutes per revolution to revolutions per minute
         End If
-        If RevPerSecond > 120 Then 'motor overspeed test
-            RevPerSecond = RevPerSecond
+        If RevPerMinute > 120 Then 'motor overspeed test
+            RevPerMinute = RevPerMinute
         End If
-        Return (RevPerSecond)
+        Return (RevPerMinute)
     End Function
 
   

@@ -408,11 +408,11 @@ Public Class Micropulse
         uplengthshow.Update()
     End Sub
 
-    Private Sub uplengthdhow_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles uplengthshow.KeyDown
+    Private Sub uplengthshow_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles uplengthshow.KeyDown
         If Motorlab.GetAsyncKeyState(Keys.Enter) Then
-            ' Values below 1 are raised to 1, to match uplength.Minimum, and values above
-            ' uplength.Maximum are lowered to it. Val gives 0 for non-numeric text.
-            If Val(uplengthshow.Text) < 1 Then uplengthshow.Text = Str(1)
+            ' Values below uplength.Minimum are raised to it, and values above uplength.Maximum
+            ' are lowered to it. Val gives 0 for non-numeric text.
+            If Val(uplengthshow.Text) < uplength.Minimum Then uplengthshow.Text = Str(uplength.Minimum)
             If Val(uplengthshow.Text) > uplength.Maximum Then uplengthshow.Text = Str(uplength.Maximum)
             uplength.Value = Val(uplengthshow.Text)
             Motorlab.SendContCom("WD" & Trim(Str(uplength.Value)) & "@4")
@@ -424,9 +424,9 @@ Public Class Micropulse
         If Motorlab.GetAsyncKeyState(Keys.Enter) Then
             Dim drv As Single
             drv = Val(Drivervoltageshow.Text)
-            ' The clamp matches the Drivervoltage track bar range of 0..5000.
-            If drv < 0 Then drv = 0
-            If drv > 5000 Then drv = 5000
+            ' The clamp matches the Drivervoltage track bar range.
+            If drv < Drivervoltage.Minimum Then drv = Drivervoltage.Minimum
+            If drv > Drivervoltage.Maximum Then drv = Drivervoltage.Maximum
             Drivervoltageshow.Text = Trim(Str(drv))
             Drivervoltage.Value = drv
             Motorlab.SendContCom("WD" & Trim(Str(drv)) & "@16")

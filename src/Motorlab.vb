@@ -499,7 +499,6 @@ Public Class Motorlab
         Dim pos1 As Integer
         Dim pos2 As Integer
         Dim Power As Single
-        Dim velocity As Single
         Dim maxpower As Single
         Dim velpwm As Single
         Dim Rval As Byte
@@ -684,10 +683,9 @@ Public Class Motorlab
                 If Power < 0 Then Power = 0
                 If Power > maxpower Then Power = maxpower
                 velpwm = Power / maxpower
-                velocity = velpwm
                 ' The colour runs blue to green over 0..1.25 W and green to red over 1.25..2.5 W.
                 ' For example, 0.625 W gives G=128, B=127.
-                If velocity <= 0.5 Then
+                If velpwm <= 0.5 Then
                     Rval = 0
                     Gval = 255 * velpwm * 2
                     Bval = 255 - Gval
@@ -699,7 +697,7 @@ Public Class Motorlab
                 ledstr = "#" & Strings.Right("00" & Hex$(Rval), 2) & Strings.Right("00" & Hex$(Gval), 2) & Strings.Right("00" & Hex$(Bval), 2)
                 Dim col As Color = System.Drawing.ColorTranslator.FromHtml(ledstr)
                 PowerBar.ForeColor = col
-                PowerBar.Value = 100 * Power / 2.5
+                PowerBar.Value = 100 * Power / maxpower
                 PowerBar.Update()
                 Currentwarning.Visible = False
                 Powerwarning.Visible = False
@@ -848,14 +846,14 @@ Public Class Motorlab
         bmp = New Bitmap(bredde, hoyde)
         g = Graphics.FromImage(bmp)
         drawPen = New Pen(Color.Blue, CInt(r2 * 0.5 * Math.Tan(Math.Atan(1) * angyd / 45)))
-        greenPen = New Pen(Color.Blue, CInt(hoyde / 30))
+        bluePen = New Pen(Color.Blue, CInt(hoyde / 30))
         drawPen2 = New Pen(Color.Black, 1)
-        bluePen = New Pen(Color.LightGreen, 4)
+        greenPen = New Pen(Color.LightGreen, 4)
         redPen = New Pen(Color.Red, 2)
         fontty = New Font("Microsoft Sans Serif", CInt(4 + hoyde / 40))
         g.TextRenderingHint = TextRenderingHint.AntiAliasGridFit
-        g.DrawArc(greenPen, xcen - r1, ycen - r1, 2 * r1, 2 * r1, 180, 360)
-        g.DrawArc(greenPen, xcen - r2, ycen - r2, 2 * r2, 2 * r2, 180, 360)
+        g.DrawArc(bluePen, xcen - r1, ycen - r1, 2 * r1, 2 * r1, 180, 360)
+        g.DrawArc(bluePen, xcen - r2, ycen - r2, 2 * r2, 2 * r2, 180, 360)
         gemvinkp = vinkp
         vinkslut = vinkp + 7 * angyd
         If lastretning = 0 And fullstep = 1 And lastdist <> 0 Then vinkp = vinkp - (0.5 * angyd)
@@ -882,7 +880,7 @@ Public Class Motorlab
 
                     xp22 = r2 * Math.Cos(Math.Atan(1) * (vinkp - (0.27 * angyd)) / 45) + xcen
                     yp22 = (0 - r2) * Math.Sin(Math.Atan(1) * (vinkp - (0.27 * angyd)) / 45) + ycen
-                    g.DrawLine(bluePen, CInt(xp11), CInt(yp11), CInt(xp22), CInt(yp22))
+                    g.DrawLine(greenPen, CInt(xp11), CInt(yp11), CInt(xp22), CInt(yp22))
                 End If
             End If
             ' Labels step once per mark in half-step mode, and once per two marks in full-step
@@ -918,7 +916,7 @@ Public Class Motorlab
         wheelbox.Image = bmp
         wheelbox.Update()
         ' The drawing tools and the image shown before are released.
-        For Each used As IDisposable In New IDisposable() {g, drawPen, greenPen, drawPen2, bluePen, redPen, fontty}
+        For Each used As IDisposable In New IDisposable() {g, drawPen, bluePen, drawPen2, greenPen, redPen, fontty}
             used.Dispose()
         Next
         If oldimage IsNot Nothing Then oldimage.Dispose()
@@ -1099,7 +1097,7 @@ Public Class Motorlab
             Lognone.Checked = gemlog
         End If
     End Sub
-    Private Sub Button1_Click_1(sender As System.Object, e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         Dim commandstr As String
         ' One full turn is fullcpr in full-step and 2*fullcpr in half-step. For example, 100 gives
         ' "S200,S-200".
@@ -1340,8 +1338,8 @@ Public Class Motorlab
         Dim drawnull As Pen
         Dim drawaksis As Pen
         Dim drawPen2 As Pen
-        Dim bluePen As Pen
         Dim greenPen As Pen
+        Dim dashPen As Pen
         Dim redPen As Pen
         Dim fontty As Font
         Dim bredde As Integer
@@ -1371,11 +1369,11 @@ Public Class Motorlab
         drawPen = New Pen(Color.Blue, 1)
         drawPen2 = New Pen(Color.Black, 1)
         drawnull = New Pen(Color.Black, 3)
-        bluePen = New Pen(Color.LightGreen, 1)
+        greenPen = New Pen(Color.LightGreen, 1)
         redPen = New Pen(Color.Red, 2)
         drawaksis = New Pen(Color.Red, 1)
-        greenPen = New Pen(Color.Red, 1)
-        greenPen.DashStyle = Drawing2D.DashStyle.DashDot
+        dashPen = New Pen(Color.Red, 1)
+        dashPen.DashStyle = Drawing2D.DashStyle.DashDot
         fontty = New Font("Microsoft Sans Serif", CInt(4 + hoyde / 40))
         g.TextRenderingHint = TextRenderingHint.AntiAliasGridFit
         xcen = hoyde / 2
@@ -1388,7 +1386,7 @@ Public Class Motorlab
 
         waxis = 0.1 * bredde
         For j = -2500 To 2500 Step 500
-            g.DrawLine(bluePen, waxis, CSng(hoyde - (j - inmin) / pixsize), bredde, CSng(hoyde - (j - inmin) / pixsize))
+            g.DrawLine(greenPen, waxis, CSng(hoyde - (j - inmin) / pixsize), bredde, CSng(hoyde - (j - inmin) / pixsize))
             g.DrawString(FormatNumber(j / 1000, 2) & "V", fontty, Brushes.Black, 1, 0 - CInt(hoyde * 0.03) + CInt(hoyde - (j - inmin) / pixsize))
 
         Next
@@ -1418,8 +1416,8 @@ Public Class Motorlab
 
 
         Next data
-        g.DrawLine(greenPen, waxis, CSng(hoyde - (oldv - inmin) / pixsize), bredde, CSng(hoyde - (oldv - inmin) / pixsize))
-        g.DrawLine(greenPen, waxis, CSng(hoyde - (minval - inmin) / pixsize), bredde, CSng(hoyde - (minval - inmin) / pixsize))
+        g.DrawLine(dashPen, waxis, CSng(hoyde - (oldv - inmin) / pixsize), bredde, CSng(hoyde - (oldv - inmin) / pixsize))
+        g.DrawLine(dashPen, waxis, CSng(hoyde - (minval - inmin) / pixsize), bredde, CSng(hoyde - (minval - inmin) / pixsize))
         g.DrawLine(redPen, bredde - 5, CSng(hoyde - (oldv - inmin) / pixsize), bredde - 5, CSng(hoyde - (minval - inmin) / pixsize))
         ' Zero-degree
         g.DrawLine(redPen, bredde - 8, CSng(hoyde - ((oldv + minval) / 2 - inmin) / pixsize), bredde, CSng(hoyde - ((oldv + minval) / 2 - inmin) / pixsize))
@@ -1428,7 +1426,7 @@ Public Class Motorlab
         wheelbox.Image = bmp
         wheelbox.Update()
         ' The drawing tools and the image shown before are released.
-        For Each used As IDisposable In New IDisposable() {g, drawPen, drawPen2, drawnull, bluePen, redPen, drawaksis, greenPen, fontty}
+        For Each used As IDisposable In New IDisposable() {g, drawPen, drawPen2, drawnull, greenPen, redPen, drawaksis, dashPen, fontty}
             used.Dispose()
         Next
         If oldimage IsNot Nothing Then oldimage.Dispose()

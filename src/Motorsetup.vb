@@ -160,7 +160,7 @@ Public Class Motorsetup
 
 
         Dim ommsg As String
-        Dim spindleappiinit As Boolean = spindleapp.Checked
+        Dim spindleappinit As Boolean = spindleapp.Checked
 
         ' Pads with spaces, then cuts to 10, so exactly the ten name addresses are overwritten;
         ' "X" becomes "X" plus nine spaces.
@@ -232,7 +232,7 @@ Public Class Motorsetup
         Motorlab.SendContCom(ommsg)
 
 
-        spindleapp.Checked = spindleappiinit
+        spindleapp.Checked = spindleappinit
 
         ' A checked box is written as 1 and a cleared one as 0.
         If spindleapp.Checked = True Then
