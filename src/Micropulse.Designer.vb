@@ -47,15 +47,15 @@ Partial Class Micropulse
         Me.mpccw = New System.Windows.Forms.Button()
         Me.Label13 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.Label3 = New System.Windows.Forms.Label()
+        Me.sensorlabel = New System.Windows.Forms.Label()
         Me.GroupBox3 = New System.Windows.Forms.GroupBox()
         Me.negccw = New System.Windows.Forms.Button()
         Me.negcw = New System.Windows.Forms.Button()
         Me.posccw = New System.Windows.Forms.Button()
         Me.poscw = New System.Windows.Forms.Button()
         Me.GroupBox4 = New System.Windows.Forms.GroupBox()
-        Me.Button3 = New System.Windows.Forms.Button()
-        Me.Button2 = New System.Windows.Forms.Button()
+        Me.prefast = New System.Windows.Forms.Button()
+        Me.prefine = New System.Windows.Forms.Button()
         Me.prebasic = New System.Windows.Forms.Button()
         Me.poslabel = New System.Windows.Forms.Label()
         Me.calprogbar = New System.Windows.Forms.ProgressBar()
@@ -302,14 +302,14 @@ Partial Class Micropulse
         Me.Label2.TabIndex = 49
         Me.Label2.Text = "BRIBEZA - Micropulse"
         '
-        'Label3
+        'sensorlabel
         '
-        Me.Label3.AutoSize = True
-        Me.Label3.Location = New System.Drawing.Point(473, 365)
-        Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(40, 13)
-        Me.Label3.TabIndex = 51
-        Me.Label3.Text = "Sensor"
+        Me.sensorlabel.AutoSize = True
+        Me.sensorlabel.Location = New System.Drawing.Point(473, 365)
+        Me.sensorlabel.Name = "sensorlabel"
+        Me.sensorlabel.Size = New System.Drawing.Size(40, 13)
+        Me.sensorlabel.TabIndex = 51
+        Me.sensorlabel.Text = "Sensor"
         '
         'GroupBox3
         '
@@ -366,8 +366,8 @@ Partial Class Micropulse
         '
         'GroupBox4
         '
-        Me.GroupBox4.Controls.Add(Me.Button3)
-        Me.GroupBox4.Controls.Add(Me.Button2)
+        Me.GroupBox4.Controls.Add(Me.prefast)
+        Me.GroupBox4.Controls.Add(Me.prefine)
         Me.GroupBox4.Controls.Add(Me.prebasic)
         Me.GroupBox4.Location = New System.Drawing.Point(745, 314)
         Me.GroupBox4.Name = "GroupBox4"
@@ -376,23 +376,23 @@ Partial Class Micropulse
         Me.GroupBox4.TabStop = False
         Me.GroupBox4.Text = "PreSet"
         '
-        'Button3
+        'prefast
         '
-        Me.Button3.Location = New System.Drawing.Point(16, 91)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(66, 27)
-        Me.Button3.TabIndex = 2
-        Me.Button3.Text = "Fast"
-        Me.Button3.UseVisualStyleBackColor = True
+        Me.prefast.Location = New System.Drawing.Point(16, 91)
+        Me.prefast.Name = "prefast"
+        Me.prefast.Size = New System.Drawing.Size(66, 27)
+        Me.prefast.TabIndex = 2
+        Me.prefast.Text = "Fast"
+        Me.prefast.UseVisualStyleBackColor = True
         '
-        'Button2
+        'prefine
         '
-        Me.Button2.Location = New System.Drawing.Point(16, 58)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(66, 27)
-        Me.Button2.TabIndex = 1
-        Me.Button2.Text = "Fine"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.prefine.Location = New System.Drawing.Point(16, 58)
+        Me.prefine.Name = "prefine"
+        Me.prefine.Size = New System.Drawing.Size(66, 27)
+        Me.prefine.TabIndex = 1
+        Me.prefine.Text = "Fine"
+        Me.prefine.UseVisualStyleBackColor = True
         '
         'prebasic
         '
@@ -450,7 +450,7 @@ Partial Class Micropulse
         Me.Controls.Add(Me.poslabel)
         Me.Controls.Add(Me.GroupBox4)
         Me.Controls.Add(Me.GroupBox3)
-        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.sensorlabel)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.GroupBox2)
         Me.Controls.Add(Me.micpulsmotorconfig)
@@ -509,7 +509,7 @@ Partial Class Micropulse
     Friend WithEvents mpcw As System.Windows.Forms.Button
     Friend WithEvents Label13 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents sensorlabel As System.Windows.Forms.Label
     Friend WithEvents antupuls As System.Windows.Forms.Label
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
     Friend WithEvents negccw As System.Windows.Forms.Button
@@ -517,8 +517,8 @@ Partial Class Micropulse
     Friend WithEvents posccw As System.Windows.Forms.Button
     Friend WithEvents poscw As System.Windows.Forms.Button
     Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
-    Friend WithEvents Button3 As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents prefast As System.Windows.Forms.Button
+    Friend WithEvents prefine As System.Windows.Forms.Button
     Friend WithEvents prebasic As System.Windows.Forms.Button
     Friend WithEvents poslabel As System.Windows.Forms.Label
     Friend WithEvents calprogbar As System.Windows.Forms.ProgressBar

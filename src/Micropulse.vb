@@ -581,7 +581,7 @@ Public Class Micropulse
         Motorlab.SendContCom("Q-")
         Motorlab.SendContCom("U0")
         Drawdot(Motorlab.sensorstate)
-        Label3.Update()
+        sensorlabel.Update()
         poslabel.Text = Motorlab.curmotorpos
         poslabel.Update()
         antupuls.Visible = False
@@ -667,7 +667,7 @@ Public Class Micropulse
         upulsecal()
     End Sub
 
-    Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
+    Private Sub prefine_Click(sender As System.Object, e As System.EventArgs) Handles prefine.Click
         Motorlab.SendContCom("WD1@4")
         Motorlab.SendContCom("WD1000@6")
         Motorlab.SendContCom("WD2000@16")
@@ -678,7 +678,7 @@ Public Class Micropulse
         upulsecal()
     End Sub
 
-    Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
+    Private Sub prefast_Click(sender As System.Object, e As System.EventArgs) Handles prefast.Click
         Motorlab.SendContCom("WD200@4")
         Motorlab.SendContCom("WD1@6")
         Motorlab.SendContCom("WD2500@16")

@@ -65,9 +65,9 @@ Partial Class Motorlab
         Me.tunerpmbox = New System.Windows.Forms.TextBox()
         Me.Label9 = New System.Windows.Forms.Label()
         Me.GroupBox3 = New System.Windows.Forms.GroupBox()
-        Me.Button3 = New System.Windows.Forms.Button()
-        Me.Button2 = New System.Windows.Forms.Button()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.alternatemotors = New System.Windows.Forms.Button()
+        Me.twomotors = New System.Windows.Forms.Button()
+        Me.oneturnback = New System.Windows.Forms.Button()
         Me.Poweronbar = New System.Windows.Forms.ProgressBar()
         Me.Label13 = New System.Windows.Forms.Label()
         Me.spindel = New System.Windows.Forms.GroupBox()
@@ -481,9 +481,9 @@ Partial Class Motorlab
         '
         'GroupBox3
         '
-        Me.GroupBox3.Controls.Add(Me.Button3)
-        Me.GroupBox3.Controls.Add(Me.Button2)
-        Me.GroupBox3.Controls.Add(Me.Button1)
+        Me.GroupBox3.Controls.Add(Me.alternatemotors)
+        Me.GroupBox3.Controls.Add(Me.twomotors)
+        Me.GroupBox3.Controls.Add(Me.oneturnback)
         Me.GroupBox3.Location = New System.Drawing.Point(1101, 69)
         Me.GroupBox3.Name = "GroupBox3"
         Me.GroupBox3.Size = New System.Drawing.Size(181, 271)
@@ -491,32 +491,32 @@ Partial Class Motorlab
         Me.GroupBox3.TabStop = False
         Me.GroupBox3.Text = "Preset Movements"
         '
-        'Button3
+        'alternatemotors
         '
-        Me.Button3.Location = New System.Drawing.Point(19, 93)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(140, 24)
-        Me.Button3.TabIndex = 2
-        Me.Button3.Text = "Alternate 2 Motors"
-        Me.Button3.UseVisualStyleBackColor = True
+        Me.alternatemotors.Location = New System.Drawing.Point(19, 93)
+        Me.alternatemotors.Name = "alternatemotors"
+        Me.alternatemotors.Size = New System.Drawing.Size(140, 24)
+        Me.alternatemotors.TabIndex = 2
+        Me.alternatemotors.Text = "Alternate 2 Motors"
+        Me.alternatemotors.UseVisualStyleBackColor = True
         '
-        'Button2
+        'twomotors
         '
-        Me.Button2.Location = New System.Drawing.Point(19, 64)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(140, 24)
-        Me.Button2.TabIndex = 1
-        Me.Button2.Text = "Two Motors"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.twomotors.Location = New System.Drawing.Point(19, 64)
+        Me.twomotors.Name = "twomotors"
+        Me.twomotors.Size = New System.Drawing.Size(140, 24)
+        Me.twomotors.TabIndex = 1
+        Me.twomotors.Text = "Two Motors"
+        Me.twomotors.UseVisualStyleBackColor = True
         '
-        'Button1
+        'oneturnback
         '
-        Me.Button1.Location = New System.Drawing.Point(19, 34)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(140, 24)
-        Me.Button1.TabIndex = 0
-        Me.Button1.Text = "1 turn and back"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.oneturnback.Location = New System.Drawing.Point(19, 34)
+        Me.oneturnback.Name = "oneturnback"
+        Me.oneturnback.Size = New System.Drawing.Size(140, 24)
+        Me.oneturnback.TabIndex = 0
+        Me.oneturnback.Text = "1 turn and back"
+        Me.oneturnback.UseVisualStyleBackColor = True
         '
         'Poweronbar
         '
@@ -865,9 +865,9 @@ Partial Class Motorlab
     Friend WithEvents tunerpmbox As System.Windows.Forms.TextBox
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
-    Friend WithEvents Button2 As System.Windows.Forms.Button
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents twomotors As System.Windows.Forms.Button
+    Friend WithEvents oneturnback As System.Windows.Forms.Button
+    Friend WithEvents alternatemotors As System.Windows.Forms.Button
     Friend WithEvents Poweronbar As System.Windows.Forms.ProgressBar
     Friend WithEvents Label13 As System.Windows.Forms.Label
     Friend WithEvents spindel As System.Windows.Forms.GroupBox

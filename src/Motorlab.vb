@@ -1097,7 +1097,7 @@ Public Class Motorlab
             Lognone.Checked = gemlog
         End If
     End Sub
-    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
+    Private Sub oneturnback_Click(sender As System.Object, e As System.EventArgs) Handles oneturnback.Click
         Dim commandstr As String
         ' One full turn is fullcpr in full-step and 2*fullcpr in half-step. For example, 100 gives
         ' "S200,S-200".
@@ -1109,7 +1109,7 @@ Public Class Motorlab
         ManuelSend_Click(sender, e)
 
     End Sub
-    Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
+    Private Sub twomotors_Click(sender As System.Object, e As System.EventArgs) Handles twomotors.Click
         Dim com1 As String
         Dim coml1 As Integer
         Dim com2 As String
@@ -1156,7 +1156,7 @@ Public Class Motorlab
 
     End Sub
 
-    Private Sub Button3_Click_1(sender As System.Object, e As System.EventArgs) Handles Button3.Click
+    Private Sub alternatemotors_Click(sender As System.Object, e As System.EventArgs) Handles alternatemotors.Click
         Dim commandstr As String
 
         ' The second line is sent only after the first reply completes. The first line is left in

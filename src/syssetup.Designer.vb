@@ -51,8 +51,8 @@ Partial Class syssetup
         Me.setupaction = New System.Windows.Forms.Label()
         Me.Label11 = New System.Windows.Forms.Label()
         Me.GroupBox5 = New System.Windows.Forms.GroupBox()
-        Me.Button1 = New System.Windows.Forms.Button()
-        Me.Label12 = New System.Windows.Forms.Label()
+        Me.restoreeeprom = New System.Windows.Forms.Button()
+        Me.restoreprogress = New System.Windows.Forms.Label()
         Me.GroupBox1.SuspendLayout
         Me.GroupBox2.SuspendLayout
         Me.GroupBox3.SuspendLayout
@@ -308,7 +308,7 @@ Partial Class syssetup
         'GroupBox5
         '
         Me.GroupBox5.BackColor = System.Drawing.SystemColors.ScrollBar
-        Me.GroupBox5.Controls.Add(Me.Button1)
+        Me.GroupBox5.Controls.Add(Me.restoreeeprom)
         Me.GroupBox5.Location = New System.Drawing.Point(539, 347)
         Me.GroupBox5.Name = "GroupBox5"
         Me.GroupBox5.Size = New System.Drawing.Size(251, 65)
@@ -316,30 +316,30 @@ Partial Class syssetup
         Me.GroupBox5.TabStop = false
         Me.GroupBox5.Text = "Factory Settings"
         '
-        'Button1
+        'restoreeeprom
         '
-        Me.Button1.Location = New System.Drawing.Point(68, 28)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(114, 24)
-        Me.Button1.TabIndex = 0
-        Me.Button1.Text = "Restore EEPROM"
-        Me.Button1.UseVisualStyleBackColor = true
+        Me.restoreeeprom.Location = New System.Drawing.Point(68, 28)
+        Me.restoreeeprom.Name = "restoreeeprom"
+        Me.restoreeeprom.Size = New System.Drawing.Size(114, 24)
+        Me.restoreeeprom.TabIndex = 0
+        Me.restoreeeprom.Text = "Restore EEPROM"
+        Me.restoreeeprom.UseVisualStyleBackColor = true
         '
-        'Label12
+        'restoreprogress
         '
-        Me.Label12.AutoSize = true
-        Me.Label12.Location = New System.Drawing.Point(639, 426)
-        Me.Label12.Name = "Label12"
-        Me.Label12.Size = New System.Drawing.Size(45, 13)
-        Me.Label12.TabIndex = 14
-        Me.Label12.Text = "Label12"
+        Me.restoreprogress.AutoSize = true
+        Me.restoreprogress.Location = New System.Drawing.Point(639, 426)
+        Me.restoreprogress.Name = "restoreprogress"
+        Me.restoreprogress.Size = New System.Drawing.Size(45, 13)
+        Me.restoreprogress.TabIndex = 14
+        Me.restoreprogress.Text = "Label12"
         '
         'syssetup
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6!, 13!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(934, 502)
-        Me.Controls.Add(Me.Label12)
+        Me.Controls.Add(Me.restoreprogress)
         Me.Controls.Add(Me.GroupBox5)
         Me.Controls.Add(Me.Label11)
         Me.Controls.Add(Me.setupaction)
@@ -392,6 +392,6 @@ End Sub
     Friend WithEvents setupaction As System.Windows.Forms.Label
     Friend WithEvents Label11 As System.Windows.Forms.Label
     Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents restoreeeprom As System.Windows.Forms.Button
+    Friend WithEvents restoreprogress As System.Windows.Forms.Label
 End Class

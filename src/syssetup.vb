@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Setup form for the driver's stored parameters. Values are read from controller memory on every
-''' activation and written back only on Save. Button1 rewrites addresses 0 to 255 from a fixed
+''' activation and written back only on Save. Restore EEPROM rewrites addresses 0 to 255 from a fixed
 ''' table.
 ''' </summary>
 Public Class syssetup
@@ -36,8 +36,8 @@ Public Class syssetup
         vdbox.Text = Trim(Str(Motorlab.Readmem("", 20)))
         sdbox.Text = Trim(Str(Motorlab.Readmem("", 21)))
 
-        ' Label12 is used only as a progress line during the restore.
-        Label12.Visible = False
+        ' restoreprogress is used only as a progress line during the restore.
+        restoreprogress.Visible = False
         setupaction.Visible = False
         setupaction.Update()
     End Sub
@@ -71,7 +71,7 @@ Public Class syssetup
     ''' Overwrites all of memory, five addresses per command, then restores Lognone and hides the
     ''' progress line.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub restoreeeprom_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles restoreeeprom.Click
         Dim command As String
         Dim menubyte(255) As Integer
         Dim subset As String
@@ -342,35 +342,35 @@ Public Class syssetup
         seensave = Motorlab.Lognone.Checked
         Motorlab.Lognone.Checked = True
 
-        Label12.Visible = True
+        restoreprogress.Visible = True
         ' Each pass packs five writes into one comma-separated command, so 51 passes cover
         ' addresses 0 to 254. For example, with c2 = 0 the command is
         ' "W1@0,W3@1,W208@2,W7@3,W88@4".
         For c2 = 0 To 250 Step 5
             command = "W" & Trim(Str(menubyte(c2))) & "@" & Trim(Str(c2))
-            ' Label12 shows the entry just added to the command, which may not have been sent yet.
-            ' Update repaints it because the loop holds the UI thread.
-            Label12.Text = "Memory#" & Str(c2) & " =" & Str(menubyte(c2))
-            Label12.Update()
+            ' restoreprogress shows the entry just added to the command, which may not have been sent
+            ' yet. Update repaints it because the loop holds the UI thread.
+            restoreprogress.Text = "Memory#" & Str(c2) & " =" & Str(menubyte(c2))
+            restoreprogress.Update()
             For c3 = 1 To 4
                 subset = "W" & Trim(Str(menubyte(c2 + c3))) & "@" & Trim(Str(c2 + c3))
-                Label12.Text = "Memory#" & Str(c2 + c3) & " =" & Str(menubyte(c2 + c3))
-                Label12.Update()
+                restoreprogress.Text = "Memory#" & Str(c2 + c3) & " =" & Str(menubyte(c2 + c3))
+                restoreprogress.Update()
                 command = command & "," & subset
             Next
             ' Stepping by 5 stops at 250, so address 255 is added to the last command, which
             ' therefore carries six writes instead of five.
             If c2 = 250 Then
                 subset = "W" & Trim(Str(menubyte(255))) & "@" & Trim(Str(255))
-                Label12.Text = "Memory#" & Str(255) & " =" & Str(menubyte(255))
-                Label12.Update()
+                restoreprogress.Text = "Memory#" & Str(255) & " =" & Str(menubyte(255))
+                restoreprogress.Update()
                 command = command & "," & subset
             End If
             ' There is one send per pass, so 51 commands in all.
             Motorlab.SendContCom(command)
         Next
         Motorlab.Lognone.Checked = seensave
-        Label12.Visible = False
+        restoreprogress.Visible = False
 
     End Sub
 

@@ -26,12 +26,12 @@ Partial Class TwinLab
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
         Me.FileToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ExitToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.MotorLabToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MicroPulseToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MotorSetupToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SystemParametersToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MotorParametersToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.HelpToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.HelpToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.twinLogo = New System.Windows.Forms.PictureBox()
         Me.MenuStrip1.SuspendLayout()
         CType(Me.twinLogo, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -39,7 +39,7 @@ Partial Class TwinLab
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileToolStripMenuItem, Me.ToolStripMenuItem1, Me.MicroPulseToolStripMenuItem, Me.MotorSetupToolStripMenuItem, Me.HelpToolStripMenuItem1})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileToolStripMenuItem, Me.MotorLabToolStripMenuItem, Me.MicroPulseToolStripMenuItem, Me.MotorSetupToolStripMenuItem, Me.HelpToolStripMenuItem})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(1034, 24)
@@ -59,11 +59,11 @@ Partial Class TwinLab
         Me.ExitToolStripMenuItem.Size = New System.Drawing.Size(92, 22)
         Me.ExitToolStripMenuItem.Text = "Exit"
         '
-        'ToolStripMenuItem1
+        'MotorLabToolStripMenuItem
         '
-        Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
-        Me.ToolStripMenuItem1.Size = New System.Drawing.Size(71, 20)
-        Me.ToolStripMenuItem1.Text = "MotorLab"
+        Me.MotorLabToolStripMenuItem.Name = "MotorLabToolStripMenuItem"
+        Me.MotorLabToolStripMenuItem.Size = New System.Drawing.Size(71, 20)
+        Me.MotorLabToolStripMenuItem.Text = "MotorLab"
         '
         'MicroPulseToolStripMenuItem
         '
@@ -90,11 +90,11 @@ Partial Class TwinLab
         Me.MotorParametersToolStripMenuItem.Size = New System.Drawing.Size(174, 22)
         Me.MotorParametersToolStripMenuItem.Text = "Motor Parameters"
         '
-        'HelpToolStripMenuItem1
+        'HelpToolStripMenuItem
         '
-        Me.HelpToolStripMenuItem1.Name = "HelpToolStripMenuItem1"
-        Me.HelpToolStripMenuItem1.Size = New System.Drawing.Size(44, 20)
-        Me.HelpToolStripMenuItem1.Text = "Help"
+        Me.HelpToolStripMenuItem.Name = "HelpToolStripMenuItem"
+        Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(44, 20)
+        Me.HelpToolStripMenuItem.Text = "Help"
         '
         'twinLogo
         '
@@ -128,9 +128,9 @@ Partial Class TwinLab
 
     End Sub
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
-    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MotorLabToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MicroPulseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents HelpToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MotorSetupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SystemParametersToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MotorParametersToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

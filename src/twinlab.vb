@@ -1,6 +1,6 @@
 Public Class TwinLab
 
-    Private Sub HelpToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripMenuItem1.Click
+    Private Sub HelpToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripMenuItem.Click
         ' Controls on an MDI parent are drawn above its child windows, so the logo is hidden
         ' first. Nothing here makes it visible again.
         twinLogo.Visible = False
@@ -16,7 +16,7 @@ Public Class TwinLab
 
   
   
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
+    Private Sub MotorLabToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MotorLabToolStripMenuItem.Click
 
         twinLogo.Visible = False
         Motorlab.MdiParent = Me

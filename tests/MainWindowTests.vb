@@ -19,7 +19,7 @@ Public Class MainWindowTests
     Public Sub HelpOpensMaximizedInsideMainWindow()
         Ui.Run(Sub()
                    Dim main = Program.Main()
-                   main.HelpToolStripMenuItem1.PerformClick()
+                   main.HelpToolStripMenuItem.PerformClick()
                    Dim help = Ui.Forms.Helpform
                    Assert.Same(main, help.MdiParent)
                    Assert.Equal(FormWindowState.Maximized, help.WindowState)
@@ -32,7 +32,7 @@ Public Class MainWindowTests
     Public Sub MotorLabOpensBenchWithVersion()
         Ui.Run(Sub()
                    Dim main = Program.Main()
-                   main.ToolStripMenuItem1.PerformClick()
+                   main.MotorLabToolStripMenuItem.PerformClick()
                    Ui.Pump()
                    Dim lab = Ui.Forms.Motorlab
                    Assert.Same(main, lab.MdiParent)

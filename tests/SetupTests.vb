@@ -133,12 +133,12 @@ Public Class SetupTests
                        Program.Send("W7@" & address)
                    Next
                    Dim logging = lab.Lognone.Checked
-                   sys.Button1.PerformClick()
+                   sys.restoreeeprom.PerformClick()
                    For Each pair In factory
                        Assert.Equal(pair.Value, lab.Readmem("", pair.Key))
                    Next
                    Assert.Equal(logging, lab.Lognone.Checked)
-                   Assert.False(sys.Label12.Visible)
+                   Assert.False(sys.restoreprogress.Visible)
                End Sub)
     End Sub
 End Class

@@ -115,7 +115,7 @@ Module Program
 
     ''' <summary>The bench, opened from the menu, connected and powered on.</summary>
     Public Function Bench() As Twindemo.Motorlab
-        Main().ToolStripMenuItem1.PerformClick()
+        Main().MotorLabToolStripMenuItem.PerformClick()
         Ui.Pump()
         Dim lab = Ui.Forms.Motorlab
         If lab.Isconnected = 0 Then lab.Connect.PerformClick()
