@@ -84,8 +84,9 @@ Public Class SetupTests
                End Sub)
     End Sub
 
-    ''' <summary>System Parameters opened (activated) from the menu after the bench.</summary>
+    ''' <summary>System Parameters opened afresh from the menu after the bench.</summary>
     Private Shared Function SystemParameters() As Twindemo.syssetup
+        Ui.Forms.syssetup.Close()
         Program.Bench()
         Program.Main().SystemParametersToolStripMenuItem.PerformClick()
         Ui.Pump()
